@@ -1,0 +1,243 @@
+Imports System.IO.Ports
+
+Public Class FormSerialSim
+    Public Event SerialRcv(sender As Object, e As EventArgs)    '受信メッセージ
+    Public Event SerialRcvErr(sender As Object, e As EventArgs)    '受信エラー
+
+    Public Function SerialPortOpen() As Boolean
+        ' Closing first lets the new settings apply on reopen.
+        If SerialPort1.IsOpen = True Then
+            SerialPort1.Close() 'COMポートを閉じる
+        End If
+
+        SerialPort1.PortName = PortName      'ポート名の設定()
+        SerialPort1.BaudRate = PortSpeed    'ボーレートの設定
+        SerialPort1.DataBits = PortDataBits    'データビットの設定()
+        SerialPort1.StopBits = PortStopBits    'ストップビットの設定()
+        SerialPort1.Parity = PortParity      'パリティーの設定()
+        SerialPort1.WriteTimeout = 2000      'タイムアウト時間
+        Try
+            SerialPort1.Open()                            'COMポートを開く
+            SerialPort1.DtrEnable = True                        'DTR制御①
+            SerialPort1.RtsEnable = True                        'RTS制御②
+            ' Receive state, attempt count and queue positions restart on every open.
+            RecvLen = 0
+            RecvFlg = 0
+            mtxSendFlgSim.WaitOne()
+            SendFlg = 0
+            mtxSendFlgSim.ReleaseMutex()
+            RecvRPos = 0
+            RecvWPos = 0
+        Catch ex As Exception
+            s_LogKado("ポートが開けませんでした", 1)
+            MessageBox.Show("ポートが開けませんでした")
+            Return False
+        End Try
+        Return True
+    End Function
+
+    Public Sub SerialPortClose()
+        If SerialPort1.IsOpen = True Then
+            SerialPort1.DtrEnable = False                       'DTR制御①
+            SerialPort1.RtsEnable = False                       'RTS制御②
+            SerialPort1.Close()                                 'COMポートを閉じる
+        End If
+    End Sub
+
+    Private Sub SerialPort1_DataReceived(ByVal sender As Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs) Handles SerialPort1.DataReceived
+
+
+        Dim i As Integer
+        Dim wLen As Integer
+        Dim wStr As String
+        Dim wByte As Byte
+        Dim WResFlg As Integer
+        ' Read returns the byte count, so minus one gives the last index; when nothing was read
+        ' the loop does not run.
+        wLen = SerialPort1.Read(RecvMsg, 0, 128) - 1
+
+        For i = 0 To wLen
+            wByte = RecvMsg(i)
+            ' ACK ends the pending send: the attempt count is cleared and the retry timer stops.
+            If wByte = &H6 Then
+                mtxSendFlgSim.WaitOne()
+                If SendFlg <> 0 Then
+                    SendFlg = 0
+                Else
+                    s_LogKado("ACK rcv SendFlg = 0", 1)
+                End If
+                mtxSendFlgSim.ReleaseMutex()
+                ' The byte is logged as its decimal text and converted back, so its value is
+                ' unchanged.
+                wStr = wByte
+                s_LogDataR(wStr)
+                wByte = CByte(wStr)
+                Timer1.Enabled = False
+            ElseIf wByte = &H2 Then 'start
+                RecvLen = 0
+                RecvFlg = 1
+                RecvMsgStrWork = ""
+            ElseIf wByte = &H3 Then 'end
+                ' ETX without a preceding STX is ignored.
+                If RecvFlg = 1 Then
+                    s_LogDataR(RecvMsgStrWork)
+                    ' ResFlg 1 checks code and length; any other value is sent back as the reply
+                    ' unchanged, and 0 sends none.
+                    If ResFlg = 1 Then
+                        ' The first two characters are the command code and RecvLen counts bytes
+                        ' between STX and ETX, so "PR" is acknowledged only at 12 or 16 bytes.
+                        wStr = Mid(RecvMsgStrWork, 1, 2)
+                        ' Anything not matched below gets NAK.
+                        WResFlg = &H15
+                        Select Case RecvLen
+                            Case 2
+                                Select Case wStr
+                                    Case "AS"
+                                        WResFlg = &H6
+                                    Case "AG"
+                                        WResFlg = &H6
+                                    Case "AI"
+                                        WResFlg = &H6
+                                    Case "AE"
+                                        WResFlg = &H6
+                                    Case "RE"
+                                        WResFlg = &H6
+                                    Case "WR"
+                                        WResFlg = &H6
+                                    Case "DI"
+                                        WResFlg = &H6
+                                End Select
+                            Case 29
+                                Select Case wStr
+                                    Case "AD"
+                                        WResFlg = &H6
+                                End Select
+                            Case 5
+                                Select Case wStr
+                                    Case "ER"
+                                        WResFlg = &H6
+                                End Select
+                            Case 12
+                                Select Case wStr
+                                    Case "PR"
+                                        WResFlg = &H6
+                                End Select
+                            Case 16
+                                Select Case wStr
+                                    Case "PR"
+                                        WResFlg = &H6
+                                End Select
+                        End Select
+                    Else
+                        WResFlg = ResFlg
+                    End If
+                    SerialAckSend(WResFlg)
+                    RecvFlg = 0
+                    ' Only an ACK reply queues the message; every other reply raises SerialRcvErr.
+                    If WResFlg = 6 Then
+                        ' Advance first, then store; wrapping past RecvEPos returns to slot 0.
+                        ' Equal read and write positions mean the new message is not stored.
+                        RecvWPos = RecvWPos + 1
+                        If RecvWPos > RecvEPos Then
+                            RecvWPos = 0
+                        End If
+                        If RecvWPos = RecvRPos Then
+                            s_LogKado("受信バッファフル", 1)
+                        Else
+                            RecvMsgStr(RecvWPos) = RecvMsgStrWork
+                            RaiseEvent SerialRcv(Me, New System.EventArgs())
+                        End If
+                    Else
+                        RaiseEvent SerialRcvErr(Me, New System.EventArgs())
+                    End If
+                End If
+            ElseIf wByte = &H15 Then
+                wStr = wByte
+                s_LogDataR(wStr)
+                wByte = CByte(wStr)
+                Timer1.Enabled = False
+                s_LogKado("NAK Recieve " & CStr(SendFlg) & "回 ", 1)
+                mtxSendFlgSim.WaitOne()
+                ' SerialSend adds one per transmission, so a message is sent at most three times
+                ' before the retry is given up.
+                If SendFlg > 2 Then
+                    s_LogKado("NAK Recieve Error", 1)
+                    SendFlg = 0
+                ElseIf SendFlg > 0 Then
+                    ' Resends the stored sSendBuf, not anything taken from the reply.
+                    SerialSend(sSendBuf)
+                End If
+                mtxSendFlgSim.ReleaseMutex()
+            Else
+                If RecvFlg = 1 Then
+                    RecvMsgStrWork = RecvMsgStrWork & Chr(wByte)
+                    RecvLen = RecvLen + 1
+                End If
+            End If
+        Next i
+
+
+    End Sub
+
+    Public Function SerialSend(ByVal buf As String) As Boolean
+        Dim wData As String
+
+        If buf = "" Then
+            Return False
+        Else
+            mtxSendFlgSim.WaitOne()
+            ' SendFlg counts attempts for the current message, under the mutex shared with the
+            ' receive handler and the timer.
+            SendFlg = SendFlg + 1
+            mtxSendFlgSim.ReleaseMutex()
+            wData = Chr(2) & buf & Chr(3)
+            Try
+                SerialPort1.Write(wData)
+            Catch ex As Exception
+                s_LogKado("送信出来ませんでした", 1)
+                SendFlg = 0
+                Return False
+            End Try
+            s_LogDataS(buf)
+            ' Wait 2000 ms for ACK or NAK before Timer1_Tick retries.
+            Timer1.Interval = 2000
+            Timer1.Enabled = True
+            Return True
+        End If
+    End Function
+
+    Private Sub SerialAckSend(ByVal buf As Byte)
+        Dim wData(2) As Byte
+        Dim wStr As String
+        ' A zero reply means nothing is written.
+        If buf > 0 Then
+            wData(0) = buf
+            Me.SerialPort1.Write(wData, 0, 1)
+            wStr = buf
+            s_LogDataS(wStr)
+            buf = CByte(wStr)
+        End If
+    End Sub
+
+    Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
+        ' Stopped first so each send gets one tick; SerialSend starts it again.
+        Timer1.Enabled = False
+        s_LogKado("Timeout " & CStr(SendFlg) & "回 ", 1)
+        mtxSendFlgSim.WaitOne()
+        If SendFlg > 2 Then
+            s_LogKado("Timeout Error", 1)
+            SendFlg = 0
+            ' Giving up also ends continuous mode.
+            If ContinuousFlg > 0 Then
+                ContinuousFlg = 0
+            End If
+        ElseIf SendFlg > 0 Then
+            SerialSend(sSendBuf)
+        End If
+        mtxSendFlgSim.ReleaseMutex()
+    End Sub
+
+    Private Sub SerialPort1_ErrorReceived(ByVal sender As Object, ByVal e As System.IO.Ports.SerialErrorReceivedEventArgs) Handles SerialPort1.ErrorReceived
+
+    End Sub
+End Class
