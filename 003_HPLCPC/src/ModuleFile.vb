@@ -146,6 +146,7 @@ Module ModuleFile
         fMaxSokuteiTime = GetMaxSokuteiTime()
 
         fAveCnt = Val(fAveCntStr)
+        fComPort = Val(fComPortStr)
         If fLogFlgStr = "1" Then
             fLogFlg = True
         Else

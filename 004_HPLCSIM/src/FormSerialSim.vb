@@ -240,4 +240,90 @@ Public Class FormSerialSim
     Private Sub SerialPort1_ErrorReceived(ByVal sender As Object, ByVal e As System.IO.Ports.SerialErrorReceivedEventArgs) Handles SerialPort1.ErrorReceived
 
     End Sub
+
+    '=====================================================================
+    ' 分析機としての応答
+    '=====================================================================
+    ''' <summary>
+    ''' Frames waiting to be sent; Timer2 sends the next one when the last was acknowledged.
+    ''' </summary>
+    Private ReadOnly sendQueue As New Queue(Of String)
+    Private adCnt As Integer                ' next recorded sample to stream
+    Private adMax As Integer                ' samples of a run: PR time × 5, at most the recorded data
+    Private streaming As Boolean
+    Private nextAD As DateTime
+    Private dueFrame As String = ""         ' AI or RI, sent at dueTime
+    Private dueTime As DateTime
+
+    Private Sub FormSerialSim_SerialRcv(sender As Object, e As EventArgs) Handles Me.SerialRcv
+        Do While RecvRPos <> RecvWPos
+            RecvRPos = RecvRPos + 1
+            If RecvRPos > RecvEPos Then
+                RecvRPos = 0
+            End If
+            Answer(RecvMsgStr(RecvRPos))
+        Loop
+    End Sub
+
+    Private Sub Answer(ByVal msg As String)
+        SyncLock sendQueue
+            Select Case Mid(msg, 1, 2)
+                Case "DI"                   'DIP SW のモードとファームウェア
+                    If SimMode >= MODE_SINGLE_L And SimMode <= MODE_DOUBLE_UVIREC Then
+                        sendQueue.Enqueue("MN" & Format(SimMode, "000"))
+                        sendQueue.Enqueue("FB" & Mid("HPLCSIM " & My.Application.Info.Version.ToString & Space(20), 1, 20))
+                    Else
+                        sendQueue.Enqueue("ER501")
+                    End If
+                Case "PR"                   'PR + P1 flow (6) + time (4) + detector (4)
+                    adMax = Math.Min(CInt(Val(Mid(msg, 9, 4))) * 5, SimDataCnt)
+                Case "AS", "AG"
+                    sendQueue.Enqueue(Mid(msg, 1, 2))
+                    adCnt = 0
+                    nextAD = Now
+                    streaming = True
+                Case "AE"
+                    streaming = False
+                    sendQueue.Clear()
+                    sendQueue.Enqueue("AE")
+                Case "AI"
+                    dueFrame = "AI"
+                    dueTime = Now.AddSeconds(3)
+                Case "RE"
+                    dueFrame = "RI"
+                    dueTime = Now.AddSeconds(1)
+            End Select
+        End SyncLock
+    End Sub
+
+    ''' <summary>
+    ''' Streams one AD record every DataRcvInterval ms (Dark 0, then the recorded UV and Vis,
+    ''' each right-aligned in 9 characters) and AE after the last; sends one frame at a time.
+    ''' </summary>
+    Private Sub Timer2_Tick(sender As Object, e As EventArgs) Handles Timer2.Tick
+        SyncLock sendQueue
+            If streaming AndAlso Now >= nextAD Then
+                If adCnt < adMax Then
+                    sendQueue.Enqueue(String.Format("AD{0,9}{1,9}{2,9}", 0, ADValue(StdUVDataRead(adCnt)), ADValue(StdVisDataRead(adCnt))))
+                    adCnt = adCnt + 1
+                    nextAD = nextAD.AddMilliseconds(DataRcvInterval)
+                Else
+                    streaming = False
+                    sendQueue.Enqueue("AE")
+                End If
+            End If
+            If dueFrame <> "" AndAlso Now >= dueTime Then
+                sendQueue.Enqueue(dueFrame)
+                dueFrame = ""
+            End If
+            If SendFlg = 0 AndAlso sendQueue.Count > 0 Then
+                sSendBuf = sendQueue.Dequeue()
+                SerialSend(sSendBuf)
+            End If
+        End SyncLock
+    End Sub
+
+    Private Shared Function ADValue(ByVal v As Double) As String
+        Return v.ToString("0.0####", Globalization.CultureInfo.InvariantCulture)
+    End Function
 End Class

@@ -154,6 +154,7 @@ Module ModuleFile
         SetSokuteiTime(fSokuteiTimeStr) '測定時間
         fMaxSokuteiTime = GetMaxSokuteiTime() '最大測定時間
         fAveCnt = CInt(Val(fAveCntStr)) '平均化回数
+        fComPort = CInt(Val(fComPortStr)) 'COMポート
         If fLogFlgStr = "1" Then
             fLogFlg = True
         Else
