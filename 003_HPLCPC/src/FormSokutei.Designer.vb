@@ -135,6 +135,9 @@ Partial Class FormSokutei
         ChartArea2.Position.Width = 100.0!
         ChartArea2.Position.Y = 3.0!
         Me.Chart1.ChartAreas.Add(ChartArea2)
+        ChartArea2.AxisX.MajorGrid.Enabled = False
+        ChartArea2.AxisY.MajorGrid.Enabled = False
+        ChartArea2.AxisY2.LabelStyle.Enabled = False
         ChartArea2.BackColor = System.Drawing.Color.Transparent
         Legend1.Docking = System.Windows.Forms.DataVisualization.Charting.Docking.Bottom
         Legend1.Name = "Legend1"

@@ -339,6 +339,9 @@ Namespace System.Windows.Forms.DataVisualization.Charting
 
         Private Sub DrawLegend(g As Graphics, legend As Legend, items As List(Of Series), r As RectangleF)
             Dim x As Single = r.X + 10
+            If legend.Alignment = StringAlignment.Far Then
+                x = r.Right - 10 - items.Sum(Function(s) 24 + g.MeasureString(If(s.LegendText <> "", s.LegendText, s.Name), legend.Font).Width + legend.ItemColumnSpacing / 5)
+            End If
             For Each s As Series In items
                 Dim text As String = If(s.LegendText <> "", s.LegendText, s.Name)
                 Using p As New Pen(s.DrawColor, Math.Max(2, s.BorderWidth))
