@@ -30,8 +30,14 @@ Public Module TestSupport
         Return True
     End Function
 
-    ''' <summary>Puts back the shipped settings, standard list and data, and empties Data\ and Log\.</summary>
+    ''' <summary>
+    ''' Closes what a test left open, puts back the shipped settings, standard list and data, and
+    ''' empties Data\ and Log\.
+    ''' </summary>
     Public Sub ResetFiles()
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+            f.Close()
+        Next
         For Each d As String In {"Data", "Log"}
             If Directory.Exists(Path.Combine(BinDir, d)) Then Directory.Delete(Path.Combine(BinDir, d), True)
         Next
@@ -44,6 +50,9 @@ Public Module TestSupport
             File.Copy(Path.Combine(src, f), Path.Combine(BinDir, f), True)
         Next
         PC.ModuleFile.s_SetteiRead()
+        ' As at a fresh start: no mode, nothing sent yet (FormSerial resends sSendBuf on a NAK).
+        PC.ModuleSerial.pmode = 0
+        PC.ModuleSerial.sSendBuf = Nothing
     End Sub
 
     ''' <summary>The shipped settings with another run time (seconds of step 1) and repeat count.</summary>

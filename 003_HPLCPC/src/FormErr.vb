@@ -198,6 +198,7 @@ FileRead_err:
                 .Items(i).SubItems.Add(errd.sErr)      'エラー内容
 
                 BF3 = BF3 + 1       '次レコード
+                If BF3 > BF2 Then BF3 = BF1
 
                 'バッファ最後？
                 If BF4 = BF3 Then Exit Do

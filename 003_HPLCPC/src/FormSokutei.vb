@@ -347,6 +347,14 @@ Public Class FormSokutei
         End If
     End Sub
 
+    ''' <summary>
+    ''' formSample refuses to close (it is kept for the next run), so it is let go of before this
+    ''' screen closes.
+    ''' </summary>
+    Private Sub FormSokutei_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+        formSample.Owner = Nothing
+    End Sub
+
     Private Sub Button_Print_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button3.Click, Button_Print.Click
         Dim hc As New HardCopyClass
         hc.HardCopy(True)
