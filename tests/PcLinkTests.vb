@@ -8,7 +8,7 @@ Public Class PcLinkTests
     Private Shared pumping As Boolean
 
     ''' <summary>The main window on the PC's side of the line, after 接続.</summary>
-    Private Shared Function Connect() As FormMainHPLC
+    Friend Shared Function Connect() As FormMainHPLC
         If Not pumping Then
             SerialLauncher.SerialPump.Start()
             pumping = True

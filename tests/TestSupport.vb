@@ -99,9 +99,11 @@ Public Class Line
 
     Private ReadOnly script As Process
     Public Shared ReadOnly PcSide As String = Path.Combine(TopDir, "run", "pc")
+    Public Shared ReadOnly SimSide As String = Path.Combine(TopDir, "run", "sim")
 
-    Public Sub New(ByVal mode As Integer)
-        Dim psi As New ProcessStartInfo("bash", """" & Path.Combine(TopDir, "stubs", "SerialLine", "serial-line.sh") & """ " & mode & " """ & Path.Combine(TopDir, "bin", "Data", "Sample1.csv") & """")
+    Public Sub New(ByVal mode As Integer, Optional ByVal data As String = Nothing)
+        If data Is Nothing Then data = Path.Combine(TopDir, "bin", "Data", "Sample1.csv")
+        Dim psi As New ProcessStartInfo("bash", """" & Path.Combine(TopDir, "stubs", "SerialLine", "serial-line.sh") & """ " & mode & " """ & data & """")
         psi.UseShellExecute = False
         script = Process.Start(psi)
         Dim ready As Boolean = False
@@ -115,6 +117,7 @@ Public Class Line
                 End Using
             End If
         Loop
+        If Not ready Then Dispose()
         Assert.True(ready, "the simulator did not answer")
     End Sub
 
@@ -130,9 +133,10 @@ End Class
 Public Class Peer
     Implements IDisposable
 
-    Private ReadOnly port As New SerialPort(Path.Combine(Line.PcSide, "COM1"), 9600)
+    Private ReadOnly port As SerialPort
 
-    Public Sub New()
+    Public Sub New(Optional ByVal side As String = Nothing)
+        port = New SerialPort(Path.Combine(If(side, Line.PcSide), "COM1"), 9600)
         port.Open()
     End Sub
 
