@@ -82,7 +82,8 @@ Public Class PcAnalyserFrameTests
                     a.Send("ER888")
                     If cycle < 3 Then
                         ' The cycle ends once its data is in (FixDataDelay): the message follows.
-                        Assert.False(WaitFor(Function() ModuleSokutei.SokuteiCnt = cycle, 0.5))
+                        Dim done As Integer = cycle
+                        Assert.False(WaitFor(Function() ModuleSokutei.SokuteiCnt = done, 0.5))
                     End If
                 Next
                 Assert.True(WaitFor(Function() ModuleSokutei.SokuteiCnt = 3 AndAlso Not main.TextBox22.Enabled))

@@ -52,7 +52,9 @@ Public Class PcLinkTests
             Dim main As FormMainHPLC = Connect()
             Try
                 main.ComboBox1.SelectedIndex = 0        ' no averaging: the file holds the recorded values
+                main.ComboBox2.SelectedIndex = 2        ' speed table 3, kept when the run starts
                 main.Button1.PerformClick()
+                Assert.Equal("03,", File.ReadAllLines(Path.Combine(BinDir, "HPLC_SpdTable.txt"))(0))
                 Dim s As FormSokutei = main.sokutei
                 Assert.IsType(Of FormLECSokutei)(s)
                 Assert.True(WaitFor(Function() s.formSample.Visible, 20))

@@ -116,4 +116,28 @@ Public Class StdSettingTests
         Assert.Equal("", ModuleStdFile.SubstringByte("ab", 5, 2))
     End Sub
 
+    <Fact>
+    Public Sub S4_FileDialogPicksTheDataFile()
+        ResetFiles()
+        Dim f As FormMain = OpenEditor()
+        Try
+            f.ListBoxStd.SelectedIndex = 1
+            ' As a user: type the file name in the dialog (it opens in Data\) and press Open.
+            Dim t As New Timer With {.Interval = 200}
+            AddHandler t.Tick, Sub()
+                                   Dim dlg As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Modal)
+                                   If dlg Is Nothing Then Exit Sub
+                                   t.Stop()
+                                   dlg.Controls.OfType(Of ComboBox).First(Function(c) c.Text = "").Text = "Sample1.csv"
+                                   dlg.Controls.OfType(Of Button).First(Function(b) b.Text = "Open").PerformClick()
+                               End Sub
+            t.Start()
+            f.ButtonGetFileName.PerformClick()
+            t.Dispose()
+            Assert.Equal("Sample1.csv", f.TextBoxStdFileName.Text)
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
 End Class

@@ -385,7 +385,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             If area.AxisX.LineWidth > 0 Then g.DrawLine(Pens.Black, plot.Left, plot.Bottom, plot.Right, plot.Bottom)
             If area.AxisY.LineWidth > 0 Then g.DrawLine(Pens.Black, plot.Left, plot.Top, plot.Left, plot.Bottom)
             If onY2 AndAlso area.AxisY2.LineWidth > 0 Then g.DrawLine(Pens.Black, plot.Right, plot.Top, plot.Right, plot.Bottom)
-            If Visible(area.AxisX) Then
+            If LabelsShown(area.AxisX) Then
                 sf.Alignment = StringAlignment.Center
                 For Each v As Double In area.AxisX.Ticks()
                     DrawText(g, area.AxisX.Label(v), area.AxisX.LabelStyle.Font, area.AxisX.LabelStyle.ForeColor, px(v), plot.Bottom + 2, sf, False)
@@ -410,7 +410,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             g.Clip = clip
         End Sub
 
-        Private Shared Function Visible(a As Axis) As Boolean
+        Private Shared Function LabelsShown(a As Axis) As Boolean
             Return a.LabelStyle.Enabled AndAlso a.LabelStyle.ForeColor.A > 0
         End Function
 
@@ -426,7 +426,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
         Private Shared Sub DrawYAxis(g As Graphics, a As Axis, plot As RectangleF, x As Single, align As StringAlignment, py As Func(Of Axis, Double, Single))
             Dim sf As New StringFormat With {.Alignment = align, .LineAlignment = StringAlignment.Center}
             Dim widest As Single = 0
-            If Visible(a) Then
+            If LabelsShown(a) Then
                 For Each v As Double In a.Ticks()
                     widest = Math.Max(widest, DrawText(g, a.Label(v), a.LabelStyle.Font, a.LabelStyle.ForeColor, x, py(a, v), sf, False))
                 Next
