@@ -8,6 +8,8 @@ Public Class PcFileTests
     <Fact>
     Public Sub SettingsKeepTheirShiftJisFieldLayout()
         ResetFiles()
+        ModuleFile.fComPort = 0
+        ModuleFile.s_SetteiRead()
         Assert.Equal("Sample1", RTrim(ModuleFile.fSampleName))
         Assert.Equal(120, ModuleFile.fMaxSokuteiTime)
         Assert.Equal(500, ModuleFile.fFlowCnt(1))

@@ -191,12 +191,20 @@ Public Class PcScreenTests
         ResetFiles()
         Dim main As FormMainHPLC = ShowMain()
         Try
-            ModuleFile.s_LogErrR("101")
-            ModuleFile.s_LogErrR("600")
+            ' A ring of three slots after four entries: the last two, oldest first, across the wrap.
+            Dim fn As Integer = FreeFile()
+            FileOpen(fn, Path.Combine(BinDir, "Data", "Err_Data.txt"), OpenMode.Random, , , Len(ModuleFile.errd))
+            FileGet(fn, ModuleFile.errh, 1)
+            ModuleFile.errh.sEndp = "00003"
+            FilePut(fn, ModuleFile.errh, 1)
+            FileClose(fn)
+            For Each code As String In {"101", "102", "402", "600"}
+                ModuleFile.s_LogErrR(code)
+            Next
             main.Button5.PerformClick()
             Dim frm As FormErr = Application.OpenForms.OfType(Of FormErr).Single()
             Assert.False(main.Visible)
-            Assert.Equal({"101", "600"}, frm.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(4).Text.Trim()))
+            Assert.Equal({"402", "600"}, frm.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(4).Text.Trim()))
             Assert.Equal("測定値がスケールオーバーしています", frm.ListView1.Items(1).SubItems(5).Text.Trim())
             ' A click on the number column's header reverses the order.
             GetType(ListView).GetMethod("OnColumnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).

@@ -348,11 +348,10 @@ Public Class FormSokutei
     End Sub
 
     ''' <summary>
-    ''' formSample refuses to close (it is kept for the next run), so it is let go of before this
-    ''' screen closes.
+    ''' formSample refuses to close (it is kept for the next run): it goes with this screen.
     ''' </summary>
     Private Sub FormSokutei_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
-        formSample.Owner = Nothing
+        formSample.Dispose()
     End Sub
 
     Private Sub Button_Print_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button3.Click, Button_Print.Click
