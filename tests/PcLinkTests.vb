@@ -182,6 +182,7 @@ Public Class PcLinkTests
                 Assert.Contains(closer.Texts, Function(t) t.Contains("ポートが開けませんでした"))
                 Assert.Equal("未接続", main.Label3.Text)
                 Assert.False(main.Button1.Enabled)
+                Assert.Equal(1, ModuleFile.fComPort)            ' the setting, not the last port tried
             Finally
                 main.Close()
             End Try

@@ -98,6 +98,7 @@ Partial Public Class FormMainHPLC
                 Exit Sub
             End If
         Next
+        fComPort = Val(fComPortStr)                 'no port: the setting stays as it was
         SetLabel3Text("未接続")
     End Sub
 
