@@ -67,12 +67,7 @@ Public Class PcFileTests
         ResetFiles()
         ModuleFile.s_LogErrInit()
         ' A ring of three slots: the fourth entry overwrites the first and drops the oldest.
-        Dim fn As Integer = FreeFile()
-        FileOpen(fn, Path.Combine(BinDir, "Data", "Err_Data.txt"), OpenMode.Random, , , Len(ModuleFile.errd))
-        FileGet(fn, ModuleFile.errh, 1)
-        ModuleFile.errh.sEndp = "00003"
-        FilePut(fn, ModuleFile.errh, 1)
-        FileClose(fn)
+        ThreeSlotErrorRing()
         Assert.Equal("送信タイムアウト", ModuleFile.s_LogErrR("101"))
         ModuleFile.s_LogErrR("102")
         ModuleFile.s_LogErrR("402")

@@ -192,12 +192,7 @@ Public Class PcScreenTests
         Dim main As FormMainHPLC = ShowMain()
         Try
             ' A ring of three slots after four entries: the last two, oldest first, across the wrap.
-            Dim fn As Integer = FreeFile()
-            FileOpen(fn, Path.Combine(BinDir, "Data", "Err_Data.txt"), OpenMode.Random, , , Len(ModuleFile.errd))
-            FileGet(fn, ModuleFile.errh, 1)
-            ModuleFile.errh.sEndp = "00003"
-            FilePut(fn, ModuleFile.errh, 1)
-            FileClose(fn)
+            ThreeSlotErrorRing()
             For Each code As String In {"101", "102", "402", "600"}
                 ModuleFile.s_LogErrR(code)
             Next

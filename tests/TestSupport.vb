@@ -64,6 +64,16 @@ Public Module TestSupport
         PC.ModuleFile.s_SetteiRead()
     End Sub
 
+    ''' <summary>Makes the error log (after s_LogErrInit) a ring of three slots.</summary>
+    Public Sub ThreeSlotErrorRing()
+        Dim fn As Integer = FreeFile()
+        FileOpen(fn, Path.Combine(BinDir, "Data", "Err_Data.txt"), OpenMode.Random, , , Len(PC.ModuleFile.errd))
+        FileGet(fn, PC.ModuleFile.errh, 1)
+        PC.ModuleFile.errh.sEndp = "00003"
+        FilePut(fn, PC.ModuleFile.errh, 1)
+        FileClose(fn)
+    End Sub
+
 End Module
 
 ''' <summary>
