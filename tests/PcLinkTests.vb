@@ -197,9 +197,11 @@ Public Class PcLinkTests
             main = Connect()
         End Using
         Try
-            main.Button3.PerformClick()
+            main.Button1.PerformClick()
             Assert.True(WaitFor(Function() main.Label4.Visible, 15))
             Assert.Equal("エラー 101 送信タイムアウト", main.Label4.Text)
+            Assert.Equal(7, ModuleSokutei.SokuteiState)
+            Assert.Equal("エラー停止", main.Label3.Text)
         Finally
             main.Close()
         End Try
@@ -221,6 +223,7 @@ Public Class PcLinkTests
                     Assert.True(WaitFor(Function() closer.Texts.Count > 0 AndAlso main.Button1.Enabled, 10))
                     Assert.Contains("簡易プライミング", closer.Texts(0))
                 End Using
+                Assert.Equal("簡易プライミングが終了しました", main.Label2.Text)
                 Assert.Equal(1, ModuleSokutei.SokuteiState)
             Finally
                 main.Close()

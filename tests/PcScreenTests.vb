@@ -201,10 +201,12 @@ Public Class PcScreenTests
             Assert.False(main.Visible)
             Assert.Equal({"402", "600"}, frm.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(4).Text.Trim()))
             Assert.Equal("測定値がスケールオーバーしています", frm.ListView1.Items(1).SubItems(5).Text.Trim())
-            ' A click on the number column's header reverses the order.
-            GetType(ListView).GetMethod("OnColumnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
-                Invoke(frm.ListView1, {New ColumnClickEventArgs(1)})
-            Assert.Equal(SortOrder.Descending, frm.ListView1.Sorting)
+            ' A click on the number column's header shows the newest first, the next the oldest first.
+            For Each order As String() In {({"600", "402"}), ({"402", "600"})}
+                GetType(ListView).GetMethod("OnColumnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+                    Invoke(frm.ListView1, {New ColumnClickEventArgs(1)})
+                Assert.Equal(order, frm.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(4).Text.Trim()))
+            Next
             frm.Close()
             Assert.True(main.Visible)
         Finally

@@ -190,7 +190,7 @@ FileRead_err:
 
                 'Listview表示データ設定
                 i = .Items.Count
-                .Items.Add(" ", i)          'インデックス
+                .Items.Add(Format$(i, "00000"), i) 'インデックス (sort key: number order)
                 .Items(i).SubItems.Add((i + 1).ToString)  'インデックス
                 .Items(i).SubItems.Add(Mid(errd.sDateTime, 1, 10))              '年月日
                 .Items(i).SubItems.Add(Mid(errd.sDateTime, 12, 8))              '時分秒

@@ -316,6 +316,7 @@ Partial Public Class FormMainHPLC
     Private Sub LinkError(ByVal errcode As String)
         If SokuteiState >= 2 And SokuteiState <= 5 Then
             UpdateSokuteiState(7)
+            SetLabel3Text("エラー停止")
         End If
         UpdLabel4(errcode)
         UpdButton1(pmode >= 1 And pmode <= 10)
@@ -416,6 +417,7 @@ Partial Public Class FormMainHPLC
         UpdateSokuteiState(10)
         Dim frm As New FormShortPrimingEnd
         frm.ShowModal()
+        Label2.Text = "簡易プライミングが終了しました"
         UpdateSokuteiState(1)
         UpdButton1(True)
     End Sub
