@@ -176,10 +176,12 @@ Public Class PcScreenTests
         Dim main As FormMainHPLC = ShowMain()
         Try
             Dim s As FormSokutei = OpenScreen(main, 1)
-            ' Hard copy presses Print Screen through user32.dll: Windows only.
-            Dim ex As Exception = Record.Exception(Sub() s.Button_Print.PerformClick())
-            Assert.NotNull(ex)
-            Assert.Contains("HardCopyClass.HardCopy", ex.StackTrace)
+            ' Hard copy empties the clipboard, presses Print Screen (user32) and prints only an
+            ' image that reached the clipboard; none does here, and the screen goes on.
+            Clipboard.SetText("before")
+            s.Button_Print.PerformClick()
+            Assert.False(Clipboard.ContainsText())
+            Assert.True(s.Visible)
             s.Close()
         Finally
             main.Close()

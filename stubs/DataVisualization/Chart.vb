@@ -82,9 +82,11 @@ Namespace System.Windows.Forms.DataVisualization.Charting
     End Class
 
     Public Class Axis
-        Public Property Minimum As Double = Double.NaN
-        Public Property Maximum As Double = Double.NaN
-        Public Property Interval As Double = Double.NaN
+        Private _minimum As Double = Double.NaN
+        Private _maximum As Double = Double.NaN
+        Private _interval As Double = Double.NaN
+        ' The chart area that holds this axis; a change of its range repaints that area's chart.
+        Friend Area As ChartArea
         Public Property Title As String = ""
         Public Property TitleFont As Font = New Font("Microsoft Sans Serif", 8)
         Public Property TitleForeColor As Color = Color.Black
@@ -96,6 +98,40 @@ Namespace System.Windows.Forms.DataVisualization.Charting
         Public Property IsLabelAutoFit As Boolean = True
         Public Property LabelAutoFitStyle As LabelAutoFitStyles
         Public Property TextOrientation As TextOrientation
+
+        Public Property Minimum As Double
+            Get
+                Return _minimum
+            End Get
+            Set(value As Double)
+                _minimum = value
+                Changed()
+            End Set
+        End Property
+
+        Public Property Maximum As Double
+            Get
+                Return _maximum
+            End Get
+            Set(value As Double)
+                _maximum = value
+                Changed()
+            End Set
+        End Property
+
+        Public Property Interval As Double
+            Get
+                Return _interval
+            End Get
+            Set(value As Double)
+                _interval = value
+                Changed()
+            End Set
+        End Property
+
+        Private Sub Changed()
+            If Area IsNot Nothing Then Area.Changed()
+        End Sub
 
         ' Range and step actually drawn: the set values, or ones taken from the data.
         Friend Lo, Hi, [Step] As Double
@@ -146,9 +182,13 @@ Namespace System.Windows.Forms.DataVisualization.Charting
         Public Property IsSameFontSizeForAllAxes As Boolean
 
         Public Sub New()
+            For Each a As Axis In {AxisX, AxisY, AxisX2, AxisY2}
+                a.Area = Me
+            Next
         End Sub
 
         Public Sub New(name As String)
+            Me.New()
             Me.Name = name
         End Sub
     End Class

@@ -14,6 +14,7 @@ run=$top/run
 mode=$1
 data=$(cd "$(dirname "$2")" && pwd)/$(basename "$2")
 [ -f "$bin/ptyshim.so" ] || gcc -shared -fPIC -O2 -o "$bin/ptyshim.so" "$here/ptyshim.c" -ldl
+[ -f "$bin/libuser32.so" ] || gcc -shared -fPIC -O2 -o "$bin/libuser32.so" "$top/stubs/User32/user32.c" -lX11 -lXtst
 export LD_PRELOAD=$bin/ptyshim.so LANG=ja_JP.UTF-8 MONO_IOMAP=all
 mkdir -p "$run/pc" "$run/sim"
 rm -f "$run/pc/COM1" "$run/sim/COM1"
