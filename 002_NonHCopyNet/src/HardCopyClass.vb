@@ -86,9 +86,12 @@ Public Class HardCopyClass
 
         Call Application.DoEvents()
 
-        ' If no image reached the clipboard, nothing is printed and no error is raised.
+        ' If no image reached the clipboard, nothing is printed and no error is raised; a captured
+        ' bitmap is disposed of once printed.
         If Clipboard.ContainsImage = True Then
-            Call PicturePrint(CType(Clipboard.GetData(DataFormats.Bitmap), Bitmap), objPrinter, lngYohakuLeft, lngYohakuTop, lngYohakuRight, lngYohakuBottom)          '??i???t??????v?????
+            Using bmp As Bitmap = CType(Clipboard.GetData(DataFormats.Bitmap), Bitmap)
+                Call PicturePrint(bmp, objPrinter, lngYohakuLeft, lngYohakuTop, lngYohakuRight, lngYohakuBottom)          '??i???t??????v?????
+            End Using
         End If
 
     End Sub
