@@ -9,15 +9,17 @@ Public Class PcAnalyserFrameTests
 
     ''' <summary>
     ''' The analyser's side of a bare line: acknowledges every frame, answers DI with mode 7 and
-    ''' echoes AS; the test sends the rest.
+    ''' echoes AS; the test sends the rest. Silent: it answers nothing; RefuseNext: it answers the
+    ''' next frame with NAK, then falls silent.
     ''' </summary>
-    Private Class HandAnalyser
+    Friend Class HandAnalyser
         Implements IDisposable
 
         Private ReadOnly socat As Process
         Private ReadOnly peer As Peer
         Private ReadOnly reader As Threading.Thread
         Private running As Boolean = True
+        Public Silent, RefuseNext As Boolean
 
         Public Sub New()
             For Each side As String In {Line.PcSide, Line.SimSide}
@@ -34,7 +36,12 @@ Public Class PcAnalyserFrameTests
         Private Sub Answer()
             Do While running
                 Dim f As String = peer.Receive(200)
-                If f Is Nothing OrElse f = "ACK" OrElse f = "NAK" Then Continue Do
+                If f Is Nothing OrElse f = "ACK" OrElse f = "NAK" OrElse Silent Then Continue Do
+                If RefuseNext Then
+                    peer.Ack(&H15)
+                    Silent = True
+                    Continue Do
+                End If
                 peer.Ack()
                 If f = "DI" Then
                     peer.Send("MN007")
@@ -129,6 +136,33 @@ Public Class PcAnalyserFrameTests
                 s.formSample.ButtonNo.PerformClick()
                 Dim rows() As String = File.ReadAllLines(Directory.GetFiles(Path.Combine(BinDir, "Data"), "Data_*.csv").Single())
                 Assert.Equal("0,エラー測定停止,UV/可視/EC", rows(14))
+            Finally
+                main.Close()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub P9_RefusedThenUnansweredIsATimeoutAndASilentLineIsLeft()
+        ResetFiles()
+        ' PR refused, and its resend unanswered: the retry timer runs on to 101.
+        Using a As New HandAnalyser
+            Dim main As FormMainHPLC = PcLinkTests.Connect()
+            Try
+                a.RefuseNext = True
+                main.Button1.PerformClick()
+                Assert.True(WaitFor(Function() main.Label4.Visible, 15))
+                Assert.Equal("エラー 101 送信タイムアウト", main.Label4.Text)
+            Finally
+                main.Close()
+            End Try
+        End Using
+        ' Nothing answers IN: the port is closed and nothing more is sent or timed out on it.
+        Using a As New HandAnalyser With {.Silent = True}, closer As New DialogCloser
+            Dim main As FormMainHPLC = PcLinkTests.Connect()
+            Try
+                Assert.Equal("未接続", main.Label3.Text)
+                Assert.False(main.Label4.Visible)
             Finally
                 main.Close()
             End Try

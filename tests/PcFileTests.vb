@@ -14,20 +14,31 @@ Public Class PcFileTests
         Assert.Equal(120, ModuleFile.fMaxSokuteiTime)
         Assert.Equal(500, ModuleFile.fFlowCnt(1))
         Assert.Equal(1, ModuleFile.fComPort)
-        ' The name as FormSampleName stores it: 44 Shift_JIS bytes.
-        ModuleFile.fSampleName = ModuleFile.SubstringByte(Mid("試料Ａ" & Space(44), 1, 44), 0, 44)
+        ' The name as FormSampleName stores it: 44 Shift_JIS bytes; a comma is part of it.
+        ModuleFile.fSampleName = ModuleFile.SubstringByte(Mid("試料,Ａ" & Space(44), 1, 44), 0, 44)
         ModuleFile.fSeriesVisible("VisIR") = False
         ModuleFile.s_SetteiWrite()
 
         Dim bytes() As Byte = SJIS.GetBytes(File.ReadAllText(Path.Combine(BinDir, "HPLC_Settei.txt")).TrimEnd())
         Assert.Equal(420, bytes.Length)
-        Assert.Equal("試料Ａ", SJIS.GetString(bytes, 0, 44).TrimEnd())
+        Assert.Equal("試料,Ａ", SJIS.GetString(bytes, 0, 44).TrimEnd())
         Assert.Equal("101", SJIS.GetString(bytes, 417, 3))
         ModuleFile.s_SetteiRead()
-        Assert.Equal("試料Ａ", RTrim(ModuleFile.fSampleName))
+        Assert.Equal("試料,Ａ", RTrim(ModuleFile.fSampleName))
         Assert.False(ModuleFile.fSeriesVisible("VisIR"))
         Assert.True(ModuleFile.fSeriesVisible("EC"))
         Assert.Equal("ODS-Column", RTrim(ModuleFile.fColumnName))
+        HPLC_SIM.ModuleFile.s_SetteiRead()
+        Assert.Equal("試料,Ａ", RTrim(HPLC_SIM.ModuleFile.fSampleName))
+
+        ' No file: the defaults, once written, read back in the same layout.
+        File.Delete(Path.Combine(BinDir, "HPLC_Settei.txt"))
+        ModuleFile.s_SetteiRead()
+        ModuleFile.s_SetteiWrite()
+        Assert.Equal(420, SJIS.GetByteCount(File.ReadAllText(Path.Combine(BinDir, "HPLC_Settei.txt")).TrimEnd()))
+        ModuleFile.s_SetteiRead()
+        Assert.Equal(5, ModuleFile.fAveCnt)
+        Assert.Equal(1, ModuleFile.fComPort)
     End Sub
 
     ''' <summary>Flows in μL/min of points 0 and 1 (P1, P2), the time of point 1, the mode.</summary>

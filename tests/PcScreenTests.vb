@@ -110,6 +110,15 @@ Public Class PcScreenTests
             Assert.Equal(8, ModuleSokutei.DataCnt)
             Assert.Equal(6, s.Chart1.Series(0).Points.Count)
             s.Close()
+
+            ' An averaging count of 0 (a settings file with "00") averages over one reading.
+            For Each mode As Integer In {1, 3, 7}
+                s = OpenScreen(main, mode)
+                ModuleFile.fAveCnt = 0
+                s.SokuteiData(AD(0.02, 0.02, 0.02))
+                Assert.Equal(0.02, If(mode = 3, ModuleSokutei.ECData(0), ModuleSokutei.UVData(0)), 6)
+                s.Close()
+            Next
         Finally
             main.Close()
         End Try
@@ -118,9 +127,10 @@ Public Class PcScreenTests
     <Fact>
     Public Sub P6_StandardOverlayWidensTheAxisAndSpareEntriesAreRefused()
         ResetFiles()
-        ' A standard with a UV peak of 0.1: the left axis doubles once, 0.0275 to 0.055.
+        ' A standard with a UV peak of 0.1: the left axis doubles once, 0.0275 to 0.055; its Vis
+        ' peak of 0.05 doubles the Vis axis, 0.03 to 0.06.
         Dim lines As List(Of String) = File.ReadAllLines(Path.Combine(BinDir, "Data", "Sample1.csv")).Take(16).ToList()
-        lines.AddRange({"0,0.001,0.001", "0,0.1,0.002", "0,0.002,0.001"})
+        lines.AddRange({"0,0.001,0.001", "0,0.1,0.05", "0,0.002,0.001"})
         File.WriteAllLines(Path.Combine(BinDir, "Data", "Sample1.csv"), lines)
         Dim main As FormMainHPLC = ShowMain()
         Try
@@ -141,6 +151,15 @@ Public Class PcScreenTests
             End Using
             Assert.Equal(2, s.Chart1.Series.Count)
             s.Close()
+
+            ' UV/Vis/EC, overlaid on the Vis axis: the label chart of that axis follows it.
+            Dim l As FormLECSokutei = DirectCast(OpenScreen(main, 7), FormLECSokutei)
+            l.Button5.PerformClick()
+            l.ComboBox_OverwriteItem.SelectedIndex = 1
+            Assert.Equal(4, l.Chart1.Series(4).Points.Count)
+            Assert.Equal(0.06, l.Chart1.ChartAreas(1).AxisY.Maximum, 6)
+            Assert.Equal(0.06, l.ChartY3Y4Axis.ChartAreas(0).AxisY.Maximum, 6)
+            l.Close()
         Finally
             main.Close()
         End Try

@@ -46,6 +46,13 @@ Public Class SimulatorTests
                 p.Send(f)
                 Assert.Equal("ACK", p.Receive())
             Next
+            ' A refused frame goes again at once, and again when that one goes unanswered.
+            p.Send("DI")
+            Assert.Equal("ACK", p.Receive())
+            Assert.Equal("MN007", p.Receive())
+            p.Ack(&H15)
+            Assert.Equal("MN007", p.Receive(1000))
+            Assert.Equal("MN007", p.Receive(3000))
         End Using
     End Sub
 

@@ -154,8 +154,9 @@ Public Class Peer
         port.Write(Chr(2) & text & Chr(3))
     End Sub
 
-    Public Sub Ack()
-        port.Write({CByte(6)}, 0, 1)
+    ''' <summary>ACK, or the reply given (&amp;H15 for NAK).</summary>
+    Public Sub Ack(Optional ByVal reply As Byte = 6)
+        port.Write({reply}, 0, 1)
     End Sub
 
     ''' <summary>"ACK", "NAK", a frame's text, or Nothing when nothing came in time.</summary>

@@ -139,6 +139,8 @@ Public Class FormECSokutei
                 ' averaged. For example, with fAveCnt 5 and DataCnt 2, indices 2, 1 and 0 are
                 ' averaged by 3, which keeps DataCnt - ji from going below zero.
                 aveCnt = DataCnt + 1
+            ElseIf fAveCnt < 1 Then
+                aveCnt = 1
             Else
                 aveCnt = fAveCnt
             End If
@@ -242,7 +244,7 @@ Public Class FormECSokutei
         'ダイナミックに更新されるグラフの為にダミーデータをセットしておく
         Me.Chart1.Series(0).Points.AddXY(0, 0)
         '二つめ以降は削除
-        If Me.Chart1.Series.Count > 2 Then
+        If Me.Chart1.Series.Count > 1 Then
             Me.Chart1.Series(1).Points.Clear()
             'ダイナミックに更新されるグラフの為にダミーデータをセットしておく
             Me.Chart1.Series(1).Points.AddXY(0, 0)

@@ -369,6 +369,8 @@ Public Class FormLECSokutei
             ' 平均処理(ave_cntは1以上. fAveCntは0もあり得る)
             If DataCnt + 1 < fAveCnt Then
                 ave_cnt = DataCnt + 1
+            ElseIf fAveCnt < 1 Then
+                ave_cnt = 1
             Else
                 ave_cnt = fAveCnt
             End If
@@ -682,6 +684,12 @@ Public Class FormLECSokutei
                             Chart1.Series(4).Points.AddXY(j, fpStdDataRead(i))
                         End If
                     Next
+                    ' ChartY3Y4Axis draws the Vis/NIR area's labels, so it follows that axis.
+                    If ComboBox_OverwriteItem.SelectedIndex = (1) Then
+                        ChartY3Y4Axis.ChartAreas(0).AxisY.Minimum = aAxis.Minimum
+                        ChartY3Y4Axis.ChartAreas(0).AxisY.Maximum = aAxis.Maximum
+                        ChartY3Y4Axis.ChartAreas(0).AxisY.Interval = aAxis.Interval
+                    End If
                 End If
             End If
         End If

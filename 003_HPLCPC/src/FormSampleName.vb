@@ -53,7 +53,9 @@ Public Class FormSampleName
     '――――― フォームが閉じる時 ―――――
     Private Sub FormSampleName_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
 
-        ' Cancelling keeps this instance alive for reuse; the close box then acts like No.
+        ' Only the user's own close is cancelled: that keeps this instance alive for reuse, and
+        ' the close box then acts like No. The owner or the application closing closes it too.
+        If e.CloseReason <> CloseReason.UserClosing Then Exit Sub
         e.Cancel = True                                 ' 閉じない
         TextBoxSampleName.Text = RTrim(fSampleName)     ' サンプル名表示
         Me.Hide()

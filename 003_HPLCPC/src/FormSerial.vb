@@ -67,16 +67,23 @@ Public Class FormSerial
             Return False
         End Try
 
+        ' This hidden form's handle lets the receive thread hand a resend to the UI thread.
+        If Not IsHandleCreated Then CreateHandle()
         Dec_Flg = 0
         i = 0
 
         ' The port counts as usable only if the instrument answers "IN" with ACK or NAK within 100
-        ' × 5 ms = 500 ms. Dec_Flg is set on the receive thread.
+        ' × 5 ms = 500 ms. Dec_Flg is set on the receive thread. Either answer will do, so the probe
+        ' is not resent: no stored command goes out on its NAK, and the attempt count and the retry
+        ' timer are cleared after the wait.
+        sSendBuf = ""
         SerialSend("IN")  '20161208no65
         While i < 100
             Threading.Thread.Sleep(5)
             i += 1
         End While
+        Timer1.Enabled = False
+        SendFlg = 0
         If Dec_Flg = 0 Then
             SerialPortClose()
             Return False
@@ -105,7 +112,7 @@ Public Class FormSerial
         Dim i As Integer
         Dim sendBuff As Integer
         Try
-            ' Any exception drops the rest of this chunk without logging.
+            ' Any exception drops the rest of this chunk; it is logged.
             recvLength = SerialPort1.Read(RecvMsg, 0, 140)
             For i = 0 To recvLength - 1
                 recvByte = RecvMsg(i)
@@ -237,6 +244,9 @@ Public Class FormSerial
                             End If
                             If RecvWPos = RecvRPos Then
                                 s_LogKado("受信バッファフル", 1)
+                                ' Steps back, so the frames still queued are not taken for an empty
+                                ' buffer.
+                                RecvWPos = If(RecvWPos = 0, RecvEPos, RecvWPos - 1)
                             Else
                                 RecvMsgStr(RecvWPos) = RecvMsgStrWork
                                 RaiseEvent SerialRcv(Me, New System.EventArgs())
@@ -252,8 +262,6 @@ Public Class FormSerial
 
                     s_LogKado("NAK Recieve " & SendFlg & "回 ", 1)
 
-                    ' Mutex is reentrant for its owning thread, so the nested WaitOne in
-                    ' SerialSend does not block here.
                     mtxSendFlg.WaitOne()
 
                     ' SendFlg counts attempts, so above 2 means three sends were rejected. A NAK
@@ -264,7 +272,8 @@ Public Class FormSerial
                         s_LogKado("NAK Recieve Error", 0)
                         SendFlg = 0
                     ElseIf SendFlg > 0 Then
-                        SerialSend(sSendBuf)
+                        ' Resent from the UI thread, whose message loop runs the retry timer.
+                        BeginInvoke(New Action(Of String)(AddressOf SerialSend), sSendBuf)
                     End If
                     mtxSendFlg.ReleaseMutex()
                 Else
@@ -275,7 +284,7 @@ Public Class FormSerial
                 End If
             Next
         Catch exp As Exception
-
+            s_LogKado("受信エラー " & exp.Message, 1)
         End Try
 
     End Sub

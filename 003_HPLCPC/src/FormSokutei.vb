@@ -123,6 +123,8 @@ Public Class FormSokutei
 
         If DataCnt + 1 < fAveCnt Then
             aveCnt = DataCnt + 1
+        ElseIf fAveCnt < 1 Then
+            aveCnt = 1
         Else
             aveCnt = fAveCnt
         End If
@@ -348,7 +350,7 @@ Public Class FormSokutei
     End Sub
 
     ''' <summary>
-    ''' formSample refuses to close (it is kept for the next run): it goes with this screen.
+    ''' formSample refuses the user's close (it is kept for the next run): it goes with this screen.
     ''' </summary>
     Private Sub FormSokutei_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
         formSample.Dispose()

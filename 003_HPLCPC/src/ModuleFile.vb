@@ -134,8 +134,8 @@ Module ModuleFile
 
         fn = FreeFile()
         FileOpen(fn, fName, OpenMode.Input)
-        ' Input reads a single delimited field, so a comma in any name would cut the record short.
-        Input(fn, readBuf)
+        ' The whole line is read, so a comma or quote in a name stays part of the record.
+        readBuf = LineInput(fn)
         FileClose(fn)
 
         SetteiStringByteSplit(readBuf)
@@ -167,17 +167,20 @@ Err1:
 
         fSampleName = "Sample1" & Space(37)
         fColumnName = "SampleColumn" & Space(32)
+        ' The strings take the field widths, 14 slots (84 and 56 characters); the arrays are
+        ' cleared to their last index.
         fFlowCntStr = ""
+        fFlowCntStrP2 = ""
         For i As Integer = 0 To SokuteiPointNum
             fFlowCnt(i) = 0
-            fFlowCntStr = fFlowCntStr & "000000"
+            If i < SokuteiPointNum Then fFlowCntStr = fFlowCntStr & "000000"
             fFlowCntP2(i) = 0
-            fFlowCntStrP2 = fFlowCntStrP2 & "000000"
+            If i < SokuteiPointNum Then fFlowCntStrP2 = fFlowCntStrP2 & "000000"
         Next i
         fSokuteiTimeStr = ""
         For i As Integer = 0 To SokuteiPointNum
             fSokuteiTime(i) = 0
-            fSokuteiTimeStr = fSokuteiTimeStr & "0000"
+            If i < SokuteiPointNum Then fSokuteiTimeStr = fSokuteiTimeStr & "0000"
         Next i
 
         SetRepeatParam()
@@ -631,11 +634,11 @@ Err1:
         End If
 
         FilePut(fn, errh, 1)
-        FileClose(fn)
 
-' On any file error, control also lands here, so the message is returned whether or not the entry
-' was written.
+' On any file error, control also lands here, so the file is closed and the message is returned
+' whether or not the entry was written.
 Err0:
+        FileClose(fn)
         s_LogErrR = sErrMsg
         Exit Function
     End Function

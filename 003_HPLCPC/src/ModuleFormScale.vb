@@ -116,9 +116,9 @@ Module ModuleFormScale
                 fk = chartCnt.ChartAreas(0).AxisX.TitleFont
                 chartCnt.ChartAreas(0).AxisX.TitleFont = New System.Drawing.Font(fk.FontFamily, fk.Size * lngW, fk.Style, System.Drawing.GraphicsUnit.Point)
 
-                ' fk still holds the unscaled X axis title font, so both Y axis titles take its
-                ' family, size and style.
+                fk = chartCnt.ChartAreas(0).AxisY.TitleFont
                 chartCnt.ChartAreas(0).AxisY.TitleFont = New System.Drawing.Font(fk.FontFamily, fk.Size * lngW, fk.Style, System.Drawing.GraphicsUnit.Point)
+                fk = chartCnt.ChartAreas(0).AxisY2.TitleFont
                 chartCnt.ChartAreas(0).AxisY2.TitleFont = New System.Drawing.Font(fk.FontFamily, fk.Size * lngW, fk.Style, System.Drawing.GraphicsUnit.Point)
 
 

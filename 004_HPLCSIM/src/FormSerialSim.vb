@@ -136,13 +136,15 @@ Public Class FormSerialSim
                     ' Only an ACK reply queues the message; every other reply raises SerialRcvErr.
                     If WResFlg = 6 Then
                         ' Advance first, then store; wrapping past RecvEPos returns to slot 0.
-                        ' Equal read and write positions mean the new message is not stored.
+                        ' Equal read and write positions mean the new message is not stored,
+                        ' and the write position steps back so the queued ones stay unread.
                         RecvWPos = RecvWPos + 1
                         If RecvWPos > RecvEPos Then
                             RecvWPos = 0
                         End If
                         If RecvWPos = RecvRPos Then
                             s_LogKado("受信バッファフル", 1)
+                            RecvWPos = If(RecvWPos = 0, RecvEPos, RecvWPos - 1)
                         Else
                             RecvMsgStr(RecvWPos) = RecvMsgStrWork
                             RaiseEvent SerialRcv(Me, New System.EventArgs())
@@ -164,8 +166,9 @@ Public Class FormSerialSim
                     s_LogKado("NAK Recieve Error", 1)
                     SendFlg = 0
                 ElseIf SendFlg > 0 Then
-                    ' Resends the stored sSendBuf, not anything taken from the reply.
-                    SerialSend(sSendBuf)
+                    ' Resends the stored sSendBuf, not anything taken from the reply, from the UI
+                    ' thread, whose message loop runs the retry timer.
+                    BeginInvoke(New Func(Of String, Boolean)(AddressOf SerialSend), sSendBuf)
                 End If
                 mtxSendFlgSim.ReleaseMutex()
             Else

@@ -141,9 +141,8 @@ Module ModuleFile
         path = My.Application.Info.DirectoryPath & "\HPLC_Settei.txt"
         FREE_FILE = FreeFile()
         FileOpen(FREE_FILE, path, OpenMode.Input)   '設定ファイルのオープン
-        ' Input reads one comma-delimited field, so the settings line must not contain commas or
-        ' quotes. Otherwise only the part before the first comma reaches the split.
-        Input(FREE_FILE, stRBuf)                     '読込み
+        ' The whole line is read, so a comma or quote in a name stays part of the record.
+        stRBuf = LineInput(FREE_FILE)                '読込み
         FileClose(FREE_FILE)
         '
         SetteiStringByteSplit(stRBuf) 'Settei扱い:1行バッファをLDB分割
@@ -174,16 +173,18 @@ Err_s_SetteiRead:
         fColumnName = "SampleColumn" & Space(32)
         fFlowCntStr = ""
         fFlowCntStrP2 = ""
+        ' The strings take the field widths, 14 slots (84 and 56 characters); the arrays are
+        ' cleared to index 14.
         For Loop_c = 0 To 14
             fFlowCnt(Loop_c) = 0
-            fFlowCntStr &= "000000"
+            If Loop_c < 14 Then fFlowCntStr &= "000000"
             fFlowCntP2(Loop_c) = 0
-            fFlowCntStrP2 &= "000000"
+            If Loop_c < 14 Then fFlowCntStrP2 &= "000000"
         Next
         fSokuteiTimeStr = ""
         For Loop_c = 0 To 14
             fSokuteiTime(Loop_c) = 0
-            fSokuteiTimeStr &= "0000"
+            If Loop_c < 14 Then fSokuteiTimeStr &= "0000"
         Next
         SetRepeatParam()
         fAveCntStr = "05"
@@ -432,7 +433,7 @@ Err_s_DataWrite:
     '-----------------------------------------------------------------------------
     Public Function s_LogErrR(ByVal sErrCode As String) As String
         ' Returns the message for sErrCode. Except for codes 108 and 888, it also appends a
-        ' timestamped entry to the ring-buffer log. On any file error it returns no text.
+        ' timestamped entry to the ring-buffer log. On a file error the message is still returned.
         Dim path As String
         Dim iFNo As Short
         Dim GetP As Integer    'ログ読込み開始位置
@@ -536,7 +537,7 @@ Err_s_DataWrite:
         FileOpen(iFNo, path, OpenMode.Random, , , 64) 'ログ書込
         FileGet(iFNo, errh, 1)              'S:読込み開始　E:読込み終了　R:次読込み位置　W:次書込み位置
         ' These conversions need the 5-digit header written by s_LogErrInit. Any error from here
-        ' on ends the function with no text returned.
+        ' on ends the function without the entry, returning the message.
         GetP = CInt(errh.sStartp)
         End_SPt = CInt(errh.sEndp)
         End_RPt = CInt(errh.sReadp)
@@ -569,6 +570,7 @@ Exit_s_LogErrR:
         Exit Function
 Err_s_LogErrR:
         FileClose(iFNo)
+        s_LogErrR = stRBuf
         Resume Exit_s_LogErrR
     End Function
     '-----------------------------------------------------------------------------
@@ -1068,9 +1070,9 @@ Err_s_DataRead:
     Public Function CheckParameter() As Integer
         ' Returns 0 when all checks pass, otherwise the code of the first failing check. 1 and 9
         ' are a flow out of range with one or two pumps (1 also a zero P1 flow), and 3 is step
-        ' times. 8 is P1 + P2 over 2000 at a point, 12 no start flow, 5 total time, and 2/6 P1/P2
-        ' volume over the limit. 10/11 are P1/P2 volume under the minimum and 13 the detector
-        ' limits. It also rewrites the repeat values and fMaxSokuteiTime.
+        ' times. 8 is P1 + P2 over 2000 at a point, 12 no start flow, and 2/6 P1/P2 volume over
+        ' the limit. 10/11 are P1/P2 volume under the minimum, 5 the total time with the repeats
+        ' and 13 the detector limits. It also rewrites the repeat values and fMaxSokuteiTime.
         Dim i As Integer
         Dim q1 As Double
         Dim q2 As Double
@@ -1155,11 +1157,6 @@ Err_s_DataRead:
             End If
         End If
 
-        ' This compares the value from before this call. fMaxSokuteiTime includes the repeat time
-        ' and is recomputed further down.
-        If fMaxSokuteiTime > TOTAL_SOKUTEI_TIME_LIMIT Then 'Total測定時間は2400秒以内
-            Return 5
-        End If
         '
         For i = 0 To SokuteiPointNum - 1 'Max吐出量(P1)
             q1 = fFlowCnt(i) / 60 '(punp分速 / 60)秒速
@@ -1226,8 +1223,12 @@ Err_s_DataRead:
             End If
         End If
 
-        ' Recomputed here because fRepeatSokuteiTime may just have changed.
+        ' Recomputed here because fRepeatSokuteiTime may just have changed, and the total, with
+        ' the repeat time, is checked against the limit only then.
         fMaxSokuteiTime = CInt(GetMaxSokuteiTime())
+        If fMaxSokuteiTime > TOTAL_SOKUTEI_TIME_LIMIT Then 'Total測定時間は2400秒以内
+            Return 5
+        End If
         '
         If (CDbl(fMaxDetVolStr) > DET_VAL_LIMIT) Or (CDbl(fMinDetVolStr) > DET_VAL_LIMIT) Then
             Return 13
@@ -1528,9 +1529,9 @@ Err_ECParameterRead:
         fEluentName = ""        '溶離液名称
         fEluentNameP2 = ""      'P2溶離液
         fRepeatNumStr = ""      '漸増(漸減)モード
-        fFlowCnt(14) = 0        'P1流量(μL/min)
-        fFlowCntP2(14) = 0      'P2流量(μL/min)
-        fSokuteiTime(14) = 0    '測定時間(sec)
+        Array.Clear(fFlowCnt, 0, fFlowCnt.Length)           'P1流量(μL/min)
+        Array.Clear(fFlowCntP2, 0, fFlowCntP2.Length)       'P2流量(μL/min)
+        Array.Clear(fSokuteiTime, 0, fSokuteiTime.Length)   '測定時間(sec)
         fMaxSokuteiTime = 0     '測定時間(sec)
         fAveCnt = 0             '平均化回数
         fLogFlg = False         'ログフラグ
