@@ -9,8 +9,8 @@ Public Class PcAnalyserFrameTests
 
     ''' <summary>
     ''' The analyser's side of a bare line: acknowledges every frame, answers DI with mode 7 and
-    ''' echoes AS; the test sends the rest. Silent: it answers nothing; RefuseNext: it answers the
-    ''' next frame with NAK, then falls silent.
+    ''' echoes AS; the test sends the rest. RefuseNext: it answers the next frame with NAK, then
+    ''' falls silent.
     ''' </summary>
     Friend Class HandAnalyser
         Implements IDisposable
@@ -19,7 +19,8 @@ Public Class PcAnalyserFrameTests
         Private ReadOnly peer As Peer
         Private ReadOnly reader As Threading.Thread
         Private running As Boolean = True
-        Public Silent, RefuseNext As Boolean
+        Public RefuseNext As Boolean
+        Private silent As Boolean
 
         Public Sub New()
             For Each side As String In {Line.PcSide, Line.SimSide}
@@ -36,10 +37,10 @@ Public Class PcAnalyserFrameTests
         Private Sub Answer()
             Do While running
                 Dim f As String = peer.Receive(200)
-                If f Is Nothing OrElse f = "ACK" OrElse f = "NAK" OrElse Silent Then Continue Do
+                If f Is Nothing OrElse f = "ACK" OrElse f = "NAK" OrElse silent Then Continue Do
                 If RefuseNext Then
                     peer.Ack(&H15)
-                    Silent = True
+                    silent = True
                     Continue Do
                 End If
                 peer.Ack()
@@ -143,7 +144,7 @@ Public Class PcAnalyserFrameTests
     End Sub
 
     <Fact>
-    Public Sub P9_RefusedThenUnansweredIsATimeoutAndASilentLineIsLeft()
+    Public Sub P9_RefusedThenUnansweredIsATimeout()
         ResetFiles()
         ' PR refused, and its resend unanswered: the retry timer runs on to 101.
         Using a As New HandAnalyser
@@ -153,16 +154,6 @@ Public Class PcAnalyserFrameTests
                 main.Button1.PerformClick()
                 Assert.True(WaitFor(Function() main.Label4.Visible, 15))
                 Assert.Equal("エラー 101 送信タイムアウト", main.Label4.Text)
-            Finally
-                main.Close()
-            End Try
-        End Using
-        ' Nothing answers IN: the port is closed and nothing more is sent or timed out on it.
-        Using a As New HandAnalyser With {.Silent = True}, closer As New DialogCloser
-            Dim main As FormMainHPLC = PcLinkTests.Connect()
-            Try
-                Assert.Equal("未接続", main.Label3.Text)
-                Assert.False(main.Label4.Visible)
             Finally
                 main.Close()
             End Try

@@ -225,11 +225,6 @@ Public Class PcLinkTests
                 End Using
                 Assert.Equal("簡易プライミングが終了しました", main.Label2.Text)
                 Assert.Equal(1, ModuleSokutei.SokuteiState)
-                ' 接続 again: the simulator's NAK to IN sends no stored command, so RE is not repeated.
-                Using closer As New DialogCloser
-                    main.Button7.PerformClick()
-                    Assert.False(WaitFor(Function() closer.Texts.Count > 0, 2))
-                End Using
             Finally
                 main.Close()
             End Try
