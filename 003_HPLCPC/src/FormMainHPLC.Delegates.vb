@@ -1,9 +1,3 @@
-Imports System
-Imports System.Drawing.Printing
-Imports System.Windows.Forms.VisualStyles.VisualStyleElement.StartPanel
-Imports System.Data.SqlTypes
-Imports System.Windows.Forms.VisualStyles.VisualStyleElement.Progress
-
 Partial Public Class FormMainHPLC
     Inherits System.Windows.Forms.Form
 
