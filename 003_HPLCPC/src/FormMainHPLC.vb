@@ -451,7 +451,7 @@ Partial Public Class FormMainHPLC
         End If
     End Sub
 
-    Private Function GetLastDataStr()
+    Private Function GetLastDataStr() As String
         Dim Last As Long
         ' Clamps the index to DataCntMax once the count runs past it; otherwise DataCnt - 1 is the
         ' newest sample.

@@ -102,7 +102,7 @@ Public Class FormSerial
 
 
     ''' <summary>
-    ''' Runs on a serial-port worker thread, not the UI thread. Reads up to 140 bytes per call and
+    ''' Runs on a serial-port worker thread, not the UI thread. Reads up to MAX_LEN bytes per call and
     ''' parses them byte by byte, so one frame may span several calls.
     ''' </summary>
     Private Sub SerialPort1_DataReceived(sender As Object, e As System.IO.Ports.SerialDataReceivedEventArgs) Handles SerialPort1.DataReceived
@@ -113,7 +113,7 @@ Public Class FormSerial
         Dim sendBuff As Integer
         Try
             ' Any exception drops the rest of this chunk; it is logged.
-            recvLength = SerialPort1.Read(RecvMsg, 0, 140)
+            recvLength = SerialPort1.Read(RecvMsg, 0, MAX_LEN)
             For i = 0 To recvLength - 1
                 recvByte = RecvMsg(i)
                 ' An ACK ends the current send. It stops the retry timer, clears the attempt

@@ -61,20 +61,15 @@ Module ModuleFile
     Public Const SPEED_TABLE_TYPE_NUM = 5 '//2018.11.05
 
     '////////////////////////////////////////////
-    Public Const MAX_TOTAL_FLOWCNT As Integer = &H7D0 '//2022.11.30 フロー総量チェック用
+    Public Const MAX_TOTAL_FLOWCNT As Integer = MAX_FLOWCNT '//2022.11.30 フロー総量チェック用
     '//////////////////////////////////////////////////////////////////////////////////////
 
     Public Const MISSING_DATA_NUM As Integer = 4 '//2023.06.09 v2.2 IR/VIS欠落データ数
 
-    Public Const DET_VAL_LIMIT As Integer = &H21 '//2022.11.07 追加 
+    Public Const DET_VAL_LIMIT As Integer = 33 '//2022.11.07 追加 
 
     '//2024.08.02 v2.2.2
     Public Const MAX_AD_LIMIT_VAL = 32700
-    ''' <summary>
-    ''' pmode tests elsewhere use this constant: MAX_AD_LIMIT_CNT is 10 for the dual-pump UV/NIR/EC
-    ''' mode, and MAX_AD_LIMIT_CNT - 2 is 8 for single-pump UV/NIR/EC. Changing the value here
-    ''' changes which pmode those tests match.
-    ''' </summary>
     Public Const MAX_AD_LIMIT_CNT = 10
 
     Public fFlowCnt(SokuteiPointNum) As Integer '//付加流量
@@ -473,7 +468,7 @@ Err1:
                 writeBuf = writeBuf & VisData(j).ToString("g")
                 PrintLine(fn, writeBuf)
             Next
-        ElseIf pmode = 8 Or pmode = MAX_AD_LIMIT_CNT Then
+        ElseIf pmode = 8 Or pmode = 10 Then
             writeBuf = writeBuf & ",UV/NIR/EC"
             PrintLine(fn, writeBuf)
             writeBuf = "電気伝導度[mV],UV測定OD値,NIR測定OD値"
@@ -895,7 +890,7 @@ Err1:
                 dCnt = dCnt + 1
             Loop
         End If
-        If pmode = 7 Or pmode = 8 Or pmode = 9 Or pmode = MAX_AD_LIMIT_CNT Then
+        If pmode = 7 Or pmode = 8 Or pmode = 9 Or pmode = 10 Then
             Do
                 readBuf = LineInput(fn)
                 dmy = Split(readBuf, ",")
@@ -941,7 +936,7 @@ Err1:
         Next i
     End Sub
 
-    Public Function GetMaxSokuteiTime()
+    Public Function GetMaxSokuteiTime() As Integer
         Dim i As Integer
         Dim rtnval As Integer
         For i = 0 To SokuteiPointNum
@@ -984,7 +979,7 @@ Err1:
                 rangecheck = True
                 Exit For
             End If
-            If pmode = 2 Or pmode = 4 Or pmode = 6 Or pmode = 9 Or pmode = MAX_AD_LIMIT_CNT Then
+            If pmode = 2 Or pmode = 4 Or pmode = 6 Or pmode = 9 Or pmode = 10 Then
                 If fFlowCntP2(i) > MAX_FLOWCNT Or (fFlowCntP2(i) < MIN_FLOWCNT And fFlowCntP2(i) <> 0) Then
                     rangecheck = True
                     Exit For
@@ -992,7 +987,7 @@ Err1:
             End If
         Next i
         If (rangecheck) Then
-            If pmode = 1 Or pmode = 3 Or pmode = 5 Or pmode = 7 Or pmode = MAX_AD_LIMIT_CNT - 2 Then
+            If pmode = 1 Or pmode = 3 Or pmode = 5 Or pmode = 7 Or pmode = 8 Then
                 Return 1 '流量設定 0<=fFlowCnt<=MAX_FLOWCNT
             Else
                 Return 9 '流量設定 0<=fFlowCnt<=MAX_FLOWCNT
@@ -1018,7 +1013,7 @@ Err1:
                 End If
             Next i
 
-            If pmode = 1 Or pmode = 3 Or pmode = 5 Or pmode = 7 Or pmode = MAX_AD_LIMIT_CNT - 2 Then
+            If pmode = 1 Or pmode = 3 Or pmode = 5 Or pmode = 7 Or pmode = 8 Then
                 For i = 0 To SokuteiPointNum - 1
                     If fFlowCnt(i) > 0 Then
                     Else
@@ -1031,7 +1026,7 @@ Err1:
                 Next i
             End If
 
-            If pmode = 2 Or pmode = 4 Or pmode = 6 Or pmode = 9 Or pmode = MAX_AD_LIMIT_CNT Then
+            If pmode = 2 Or pmode = 4 Or pmode = 6 Or pmode = 9 Or pmode = 10 Then
                 For i = 0 To SokuteiPointNum - 1
                     If (fFlowCnt(i) + fFlowCntP2(i)) > MAX_FLOWCNT Then
                         Return 8
@@ -1041,7 +1036,7 @@ Err1:
 
             '//2019.12.13　DualPumpPmodeでP1 OFF P2 ON の場合レンジエラーになるため修正
             ' ///////////////////////////////////////////////////////////////////
-            If pmode = 2 Or pmode = 4 Or pmode = 6 Or pmode = 9 Or pmode = MAX_AD_LIMIT_CNT Then
+            If pmode = 2 Or pmode = 4 Or pmode = 6 Or pmode = 9 Or pmode = 10 Then
                 ' Dual-pump modes need at least one pump running at the first point; either pump
                 ' alone may be zero.
                 If fFlowCnt(0) = 0 And fFlowCntP2(0) = 0 Then
@@ -1078,7 +1073,7 @@ Err1:
             If v < MIN_FLOW_VOLUME And f2PmodePumpFlg <> 2 Then
                 Return 10 '吐出量が50μL未満です。
             End If
-            If pmode = 2 Or pmode = 4 Or pmode = 6 Or pmode = 9 Or pmode = MAX_AD_LIMIT_CNT Then
+            If pmode = 2 Or pmode = 4 Or pmode = 6 Or pmode = 9 Or pmode = 10 Then
                 v = 0.0
                 For i = 0 To SokuteiPointNum - 2
                     f1 = fFlowCntP2(i) / 60
@@ -1110,7 +1105,7 @@ Err1:
             ' repeat branch ran.
             If v2 >= TOTAL_FLOW_VOLUME Then
                 fRepeatSokuteiTime = Int(TOTAL_FLOW_VOLUME / (fRepeatFlowCnt / 60))
-            ElseIf pmode = 2 Or pmode = 4 Or pmode = 6 Or pmode = 9 Or pmode = MAX_AD_LIMIT_CNT Then
+            ElseIf pmode = 2 Or pmode = 4 Or pmode = 6 Or pmode = 9 Or pmode = 10 Then
                 If fv >= TOTAL_FLOW_VOLUME Then
                     fRepeatSokuteiTime = Int(TOTAL_FLOW_VOLUME / (fRepeatFlowCntP2 / 60))
                 End If
@@ -1122,7 +1117,7 @@ Err1:
                 Return 5 '測定時間が制限を超過しています.
             End If
 
-            ' With Option Strict Off, the strings are compared as numbers against 33 (&H21). "32"
+            ' With Option Strict Off, the strings are compared as numbers against 33. "32"
             ' passes and "34" fails. A non-numeric string raises a cast error to the caller.
             If (fMaxDetVolStr > DET_VAL_LIMIT) Or (fMinDetVolStr > DET_VAL_LIMIT) Then
                 Return 13 '検出器の値が異常です。
@@ -1255,8 +1250,8 @@ Err1:
         For i = 0 To SPEED_TABLE_TYPE_NUM - 1
             ' Example: "000010000050002000" gives 10, 50 and 2000. Values must not decrease from
             ' first to third.
-            f1 = Val(Mid(fSpdTableFlowStr(i), &H1, 6))
-            f2 = Val(Mid(fSpdTableFlowStr(i), &H7, 6))
+            f1 = Val(Mid(fSpdTableFlowStr(i), 1, 6))
+            f2 = Val(Mid(fSpdTableFlowStr(i), 7, 6))
             f3 = Val(Mid(fSpdTableFlowStr(i), 13, 6))
             If f1 > f2 Or f2 > f3 Then
                 Return 1 'speed tableの設定値が不正 min<initial<max
@@ -1321,7 +1316,7 @@ Err1:
         Next i
         ' Single-pump modes always get 0. Dual-pump modes get 1 when only P1 has flow, 2 when only
         ' P2 does, and 3 when both do or both are all zero.
-        If pmode = 1 Or pmode = 3 Or pmode = 5 Or pmode = 7 Or pmode = MAX_AD_LIMIT_CNT - 2 Then
+        If pmode = 1 Or pmode = 3 Or pmode = 5 Or pmode = 7 Or pmode = 8 Then
             f2PmodePumpFlg = &H0
         ElseIf fFlowCntStr = sZeroFlowCntStr Then
             If fFlowCntStrP2 <> sZeroFlowCntStr Then

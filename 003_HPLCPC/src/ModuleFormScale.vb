@@ -10,9 +10,6 @@ Module ModuleFormScale
     Public lngHeight As Long
     Public lngWidthForm As Long
     Public lngHeightForm As Long
-    ''' <summary>
-    ''' 740/1280 = 0.578125 is the factor used to derive form height from screen width.
-    ''' </summary>
     Public Const lngWidthOrg As Long = 1280
     Public Const lngHeightOrg As Long = 740
     Public initScreenOrientation As ScreenOrientation
@@ -23,10 +20,6 @@ Module ModuleFormScale
     Public lngHeightMain As Long
     Public lngWidthFormMain As Long
     Public lngHeightFormMain As Long
-    ''' <summary>
-    ''' 503/987 = 0.5096251266464032 is the factor FormControlReSizeMain2 uses for the main form
-    ''' height.
-    ''' </summary>
     Public Const lngWidthOrgMain As Long = 987
     Public Const lngHeightOrgMain As Long = 503
 
@@ -45,11 +38,11 @@ Module ModuleFormScale
         s_LogKado("画面サイズ 比率[" & lngW & "]", 3)
 
         If lngW >= 1 Then
-            frmName.Size = New Size(1280, 740)
+            frmName.Size = New Size(lngWidthOrg, lngHeightOrg)
             Return False
         Else
             lngWidthForm = lngWidth
-            lngHeightForm = lngWidth * 0.578125
+            lngHeightForm = lngWidth * lngHeightOrg / lngWidthOrg
 
             ' フォームを補正
             If lngW < 0.7 Then
@@ -164,7 +157,7 @@ Module ModuleFormScale
 
         lngWidthForm = w
         lngWidth = w
-        lngHeightForm = w * 0.578125
+        lngHeightForm = w * lngHeightOrg / lngWidthOrg
         If lngWidthForm > 640 Then
         Else
             ' フォームを補正
@@ -234,7 +227,7 @@ Module ModuleFormScale
         lngWidthMain = w
         ' E.g. an 800-wide screen gives ratio about 0.81 and height 408, plus 10 for widths up to
         ' 800, so 418.
-        lngHeightFormMain = w * 0.5096251266464032
+        lngHeightFormMain = w * lngHeightOrgMain / lngWidthOrgMain
         If lngWidthFormMain > 800 Then
         Else
             '' フォームを補正
