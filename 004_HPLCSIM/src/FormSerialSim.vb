@@ -67,11 +67,7 @@ Public Class FormSerialSim
                     s_LogKado("ACK rcv SendFlg = 0", 1)
                 End If
                 mtxSendFlgSim.ReleaseMutex()
-                ' The byte is logged as its decimal text and converted back, so its value is
-                ' unchanged.
-                wStr = wByte
-                s_LogDataR(wStr)
-                wByte = CByte(wStr)
+                s_LogDataR(wByte)
                 Timer1.Enabled = False
             ElseIf wByte = &H2 Then 'start
                 RecvLen = 0
@@ -154,11 +150,9 @@ Public Class FormSerialSim
                     End If
                 End If
             ElseIf wByte = &H15 Then
-                wStr = wByte
-                s_LogDataR(wStr)
-                wByte = CByte(wStr)
+                s_LogDataR(wByte)
                 Timer1.Enabled = False
-                s_LogKado("NAK Recieve " & CStr(SendFlg) & "回 ", 1)
+                s_LogKado("NAK Recieve " & SendFlg & "回 ", 1)
                 mtxSendFlgSim.WaitOne()
                 ' SerialSend adds one per transmission, so a message is sent at most three times
                 ' before the retry is given up.
@@ -211,21 +205,18 @@ Public Class FormSerialSim
 
     Private Sub SerialAckSend(ByVal buf As Byte)
         Dim wData(2) As Byte
-        Dim wStr As String
         ' A zero reply means nothing is written.
         If buf > 0 Then
             wData(0) = buf
             Me.SerialPort1.Write(wData, 0, 1)
-            wStr = buf
-            s_LogDataS(wStr)
-            buf = CByte(wStr)
+            s_LogDataS(buf)
         End If
     End Sub
 
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
         ' Stopped first so each send gets one tick; SerialSend starts it again.
         Timer1.Enabled = False
-        s_LogKado("Timeout " & CStr(SendFlg) & "回 ", 1)
+        s_LogKado("Timeout " & SendFlg & "回 ", 1)
         mtxSendFlgSim.WaitOne()
         If SendFlg > 2 Then
             s_LogKado("Timeout Error", 1)

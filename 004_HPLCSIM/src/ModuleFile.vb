@@ -50,9 +50,9 @@ Module ModuleFile
     ''' A bound of 14 gives 15 elements, 0–14. The 84-character flow string holds fields for 14 of
     ''' them.
     ''' </summary>
-    Public fFlowCnt(14) As Integer      'P1流量(μL/min)
-    Public fFlowCntP2(14) As Integer    'P2流量(μL/min)
-    Public fSokuteiTime(14) As Integer  '測定時間(sec)
+    Public fFlowCnt(SokuteiPointNum) As Integer      'P1流量(μL/min)
+    Public fFlowCntP2(SokuteiPointNum) As Integer    'P2流量(μL/min)
+    Public fSokuteiTime(SokuteiPointNum) As Integer  '測定時間(sec)
     Public fMaxSokuteiTime As Integer   '測定時間(sec)
     Public fAveCnt As Integer           '平均化回数
     Public fLogFlg As Boolean           'ログフラグ
@@ -175,16 +175,16 @@ Err_s_SetteiRead:
         fFlowCntStrP2 = ""
         ' The strings take the field widths, 14 slots (84 and 56 characters); the arrays are
         ' cleared to index 14.
-        For Loop_c = 0 To 14
+        For Loop_c = 0 To SokuteiPointNum
             fFlowCnt(Loop_c) = 0
-            If Loop_c < 14 Then fFlowCntStr &= "000000"
+            If Loop_c < SokuteiPointNum Then fFlowCntStr &= "000000"
             fFlowCntP2(Loop_c) = 0
-            If Loop_c < 14 Then fFlowCntStrP2 &= "000000"
+            If Loop_c < SokuteiPointNum Then fFlowCntStrP2 &= "000000"
         Next
         fSokuteiTimeStr = ""
-        For Loop_c = 0 To 14
+        For Loop_c = 0 To SokuteiPointNum
             fSokuteiTime(Loop_c) = 0
-            If Loop_c < 14 Then fSokuteiTimeStr &= "0000"
+            If Loop_c < SokuteiPointNum Then fSokuteiTimeStr &= "0000"
         Next
         SetRepeatParam()
         fAveCntStr = "05"
@@ -346,8 +346,6 @@ Err_s_ParameterRead:
         Dim FREE_FILE As Short
         Dim step_c As Integer
         Dim Loop_c As Integer
-        Dim l1 As Integer
-        Dim l2 As Integer
         '
         On Error GoTo Err_s_DataWrite
         '
@@ -368,7 +366,7 @@ Err_s_ParameterRead:
         step_c = 1
         ' Index 0 is the start row. Steps 1–7 come from the odd indices 1, 3, …, 13, so even
         ' indices above 0 are not written.
-        For Loop_c = 1 To 13 Step 2
+        For Loop_c = 1 To SokuteiPointNum - 1 Step 2
             stWriteBuf = step_c.ToString & "," & fSokuteiTime(Loop_c).ToString & _
                            "," & fFlowCnt(Loop_c).ToString & _
                            "," & fFlowCntP2(Loop_c).ToString
@@ -390,12 +388,11 @@ Err_s_ParameterRead:
         End If
         PrintLine(FREE_FILE, stWriteBuf)
         '----- 測定data -----
-        If (pMode = 1) Or (pMode = 2) Then
+        If (pmode = 1) Or (pmode = 2) Then
             stWriteBuf = "ダーク測定OD値,ＵＶ測定OD値,可視測定OD値"
             PrintLine(FREE_FILE, stWriteBuf)
             ' With DataCnt = 0 the loop runs from 0 to -1 and writes no rows.
-            l1 = DataCnt - 1 '測定Data数
-            For Loop_c = 0 To l1
+            For Loop_c = 0 To DataCnt - 1 '測定Data数
                 stWriteBuf = DarkData(Loop_c).ToString("g")
                 stWriteBuf &= ","
                 stWriteBuf &= UVData(Loop_c).ToString("g")
@@ -403,11 +400,10 @@ Err_s_ParameterRead:
                 stWriteBuf &= VisData(Loop_c).ToString("g")
                 PrintLine(FREE_FILE, stWriteBuf)
             Next
-        ElseIf (pMode = 3) Or (pMode = 4) Then
+        ElseIf (pmode = 3) Or (pmode = 4) Then
             stWriteBuf = "電気伝導度[μS/cm],温度[℃],測定データ絶対値"
             PrintLine(FREE_FILE, stWriteBuf)
-            l2 = DataCnt - 1 '測定Data数
-            For Loop_c = 0 To l2
+            For Loop_c = 0 To DataCnt - 1 '測定Data数
                 stWriteBuf = ECData(Loop_c).ToString("g")
                 stWriteBuf &= ","
                 stWriteBuf &= ECTempData(Loop_c).ToString("g")
@@ -436,99 +432,99 @@ Err_s_DataWrite:
         ' timestamped entry to the ring-buffer log. On a file error the message is still returned.
         Dim path As String
         Dim iFNo As Short
-        Dim GetP As Integer    'ログ読込み開始位置
-        Dim End_SPt As Integer
-        Dim End_RPt As Integer
-        Dim End_WPt As Integer
+        Dim sStartp As Integer    'ログ読込み開始位置
+        Dim sEndp As Integer
+        Dim sReadp As Integer
+        Dim sWritep As Integer
         '
         On Error GoTo Err_s_LogErrR
         '
-        Dim stRBuf As String
+        Dim sErrMsg As String
         path = My.Application.Info.DirectoryPath & "\Data\Err_Data.txt" 'ログフォルダ内エラーログパス
         '
         '----------------- Δerr（エラーログ書込） -----------------
         Select Case Val(sErrCode)
             Case 1
-                stRBuf = "インジェクタレバーを下にして下さい"
+                sErrMsg = "インジェクタレバーを下にして下さい"
             Case 2
-                stRBuf = "ポンプ原点エラー"
+                sErrMsg = "ポンプ原点エラー"
             Case 3
-                stRBuf = "パラメータエラー"
+                sErrMsg = "パラメータエラー"
             Case 4
-                stRBuf = "吐出原点センサーON"
+                sErrMsg = "吐出原点センサーON"
             Case 5
-                stRBuf = "吸引原点センサーOFF"
+                sErrMsg = "吸引原点センサーOFF"
             Case 7
-                stRBuf = "メモリー書込みエラー"
+                sErrMsg = "メモリー書込みエラー"
             Case 10
-                stRBuf = "測定中インジェクタ操作有りエラー"
+                sErrMsg = "測定中インジェクタ操作有りエラー"
             Case 101
-                stRBuf = "送信タイムアウト"
+                sErrMsg = "送信タイムアウト"
             Case 102
-                stRBuf = "送信NAK応答エラー"
+                sErrMsg = "送信NAK応答エラー"
             Case 106
-                stRBuf = "検出器エラー（ダーク）"
+                sErrMsg = "検出器エラー（ダーク）"
             Case 108
-                stRBuf = "パラメータ計算中"
+                sErrMsg = "パラメータ計算中"
                 ' Code 108 returns its text without writing a log entry.
-                Return stRBuf
+                Return sErrMsg
             Case 206
-                stRBuf = "検出器エラー（UV）"
+                sErrMsg = "検出器エラー（UV）"
             Case 306
-                stRBuf = "検出器エラー（Vis）"
+                sErrMsg = "検出器エラー（Vis）"
             Case 401
-                stRBuf = "P1総吐出量が最大吐出量を超過しています"
+                sErrMsg = "P1総吐出量が最大吐出量を超過しています"
             Case 402
-                stRBuf = "流量は1～2000μL/minにしてください"
+                sErrMsg = "流量は1～2000μL/minにしてください"
             Case 403
-                stRBuf = "測定時間を正しく設定してください"
+                sErrMsg = "測定時間を正しく設定してください"
             Case 404
-                stRBuf = "P1流量を正しく設定してください"
+                sErrMsg = "P1流量を正しく設定してください"
             Case 405
-                stRBuf = "合計測定時間が制限を超過しています"
+                sErrMsg = "合計測定時間が制限を超過しています"
             Case 406
-                stRBuf = "スピードテーブルのデータが異常です"
+                sErrMsg = "スピードテーブルのデータが異常です"
             Case 407
-                stRBuf = "P2総吐出量が最大吐出量を超過しています"
+                sErrMsg = "P2総吐出量が最大吐出量を超過しています"
             Case 408
-                stRBuf = "P2流量を正しく設定してください"
+                sErrMsg = "P2流量を正しく設定してください"
             Case 409
-                stRBuf = "ECパラメータ書式が異常です"
+                sErrMsg = "ECパラメータ書式が異常です"
             Case 410
-                stRBuf = "ステップ内合計流量が制限超過しています"
+                sErrMsg = "ステップ内合計流量が制限超過しています"
             Case 411
-                stRBuf = "流量は0～2000μL/minにしてください"
+                sErrMsg = "流量は0～2000μL/minにしてください"
             Case 412
-                stRBuf = "P1総吐出量が最小吐出量未満です"
+                sErrMsg = "P1総吐出量が最小吐出量未満です"
             Case 413
-                stRBuf = "P2総吐出量が最小吐出量未満です"
+                sErrMsg = "P2総吐出量が最小吐出量未満です"
             Case 414
-                stRBuf = "開始時流量を正しく設定してください"
+                sErrMsg = "開始時流量を正しく設定してください"
             Case 415
-                stRBuf = "検出器上/下限値設定を確認してください"
+                sErrMsg = "検出器上/下限値設定を確認してください"
             Case 888
                 ' Code 888 is a progress notice and is not logged. Every call counts SokuteiCnt
                 ' up, so "終了処理中です" appears only on the call where the count equals the repeat
                 ' number.
                 SokuteiCnt += 1
                 If SokuteiCnt = Val(fRepeatNumStr) Then
-                    stRBuf = "終了処理中です"
+                    sErrMsg = "終了処理中です"
                 Else
-                    stRBuf = "吸引中です"
+                    sErrMsg = "吸引中です"
                 End If
-                Return stRBuf
+                Return sErrMsg
             Case 501 'HPLCout.exe用(本番システム)
-                stRBuf = "DIP SW 設定エラー"
-                ' pMode 100 matches none of the modes 1–4 tested in this module. For example,
+                sErrMsg = "DIP SW 設定エラー"
+                ' pmode 100 matches none of the modes 1–4 tested in this module. For example,
                 ' s_DataWrite then writes headers without data rows.
-                pMode = 100 'ERROR
+                pmode = 100 'ERROR
             Case Else
-                stRBuf = "未定義エラー"  'Debug用
+                sErrMsg = "未定義エラー"  'Debug用
         End Select
         '
         errd.sDateTime = Format(Now, "yyyy/MM/dd HH:mm:ss ") '日付時刻
         errd.sCode = sErrCode                           'エラーコード
-        errd.sErr = stRBuf                              '詳細
+        errd.sErr = sErrMsg                              '詳細
         errd.sCrLf = vbCrLf
         '
         iFNo = FreeFile()
@@ -538,39 +534,39 @@ Err_s_DataWrite:
         FileGet(iFNo, errh, 1)              'S:読込み開始　E:読込み終了　R:次読込み位置　W:次書込み位置
         ' These conversions need the 5-digit header written by s_LogErrInit. Any error from here
         ' on ends the function without the entry, returning the message.
-        GetP = CInt(errh.sStartp)
-        End_SPt = CInt(errh.sEndp)
-        End_RPt = CInt(errh.sReadp)
-        End_WPt = CInt(errh.sWritep)
+        sStartp = CInt(errh.sStartp)
+        sEndp = CInt(errh.sEndp)
+        sReadp = CInt(errh.sReadp)
+        sWritep = CInt(errh.sWritep)
         ' Slot n lives in record n + 1 because record 1 is the header. Slot 1 is record 2 and slot
         ' 10000 is record 10001.
-        FilePut(iFNo, errd, End_WPt + 1)
-        End_WPt += 1
+        FilePut(iFNo, errd, sWritep + 1)
+        sWritep += 1
         ' Past the end slot, the write pointer wraps to the start slot. After slot 10000 is
         ' written, the pointer is 1 again.
-        If End_WPt > End_SPt Then
-            End_WPt = GetP
+        If sWritep > sEndp Then
+            sWritep = sStartp
         End If
-        errh.sWritep = Format(End_WPt, "00000")
+        errh.sWritep = Format(sWritep, "00000")
         ' The write pointer has caught up with the read pointer, so the ring is full. The read
         ' pointer moves one slot ahead and wraps the same way, and the oldest entry is overwritten
         ' next.
-        If End_WPt = End_RPt Then
-            End_RPt += 1
-            If End_RPt > End_SPt Then
-                End_RPt = GetP
+        If sWritep = sReadp Then
+            sReadp += 1
+            If sReadp > sEndp Then
+                sReadp = sStartp
             End If
-            errh.sReadp = Format(End_RPt, "00000")
+            errh.sReadp = Format(sReadp, "00000")
         End If
         FilePut(iFNo, errh, 1)
         FileClose(iFNo)
         '
-        Return stRBuf
+        Return sErrMsg
 Exit_s_LogErrR:
         Exit Function
 Err_s_LogErrR:
         FileClose(iFNo)
-        s_LogErrR = stRBuf
+        s_LogErrR = sErrMsg
         Resume Exit_s_LogErrR
     End Function
     '-----------------------------------------------------------------------------
@@ -1005,7 +1001,7 @@ Err_s_DataRead:
         ' first; field 2 is characters 13–18. Fields past the end of the string give 0, so an
         ' 84-character string leaves index 14 at 0.
         Dim Loop_c As Integer
-        For Loop_c = 0 To 14
+        For Loop_c = 0 To SokuteiPointNum
             buf = Mid(fFlowCntStr, (Loop_c * 6 + 1), 6)
             fFlowCnt(Loop_c) = CInt(Val(buf))
         Next
@@ -1019,7 +1015,7 @@ Err_s_DataRead:
     Public Sub SetFlowCntP2(ByVal buf As String)
         ' Same as SetFlowCnt, reading fFlowCntStrP2 into fFlowCntP2.
         Dim Loop_c As Integer
-        For Loop_c = 0 To 14
+        For Loop_c = 0 To SokuteiPointNum
             buf = Mid(fFlowCntStrP2, (Loop_c * 6 + 1), 6)
             fFlowCntP2(Loop_c) = CInt(Val(buf))
         Next
@@ -1034,7 +1030,7 @@ Err_s_DataRead:
         ' Fills fSokuteiTime from fSokuteiTimeStr in 4-character fields; field 3 is characters
         ' 13–16. With a 56-character string, index 14 becomes 0.
         Dim Loop_c As Integer
-        For Loop_c = 0 To 14
+        For Loop_c = 0 To SokuteiPointNum
             buf = Mid(fSokuteiTimeStr, (Loop_c * 4 + 1), 4)
             fSokuteiTime(Loop_c) = CInt(Val(buf))
         Next
@@ -1045,15 +1041,15 @@ Err_s_DataRead:
     '   戻り値：最大測定時間
     '   備考  ：
     '-----------------------------------------------------------------------------
-    Public Function GetMaxSokuteiTime()
+    Public Function GetMaxSokuteiTime() As Integer
         ' The last nonzero time, scanning down from index 14, is the end of the programmed steps.
         ' Repeats add (repeat number − 1) × fRepeatSokuteiTime. With a last time of 600, repeat
         ' "03" and a repeat time of 600, the result is 600 + 2 × 600 = 1800 s. If all times are
         ' zero it returns 0 with no repeat time added.
         Dim Loop_c As Integer
         Dim MaxT As Integer
-        For Loop_c = 0 To 14
-            MaxT = fSokuteiTime(14 - Loop_c) '最大値捜し
+        For Loop_c = 0 To SokuteiPointNum
+            MaxT = fSokuteiTime(SokuteiPointNum - Loop_c) '最大値捜し
             If MaxT <> 0 Then
                 MaxT = CInt(MaxT + (Val(fRepeatNumStr) - 1) * fRepeatSokuteiTime) 'repeat時追加時間
                 Return MaxT
@@ -1097,7 +1093,7 @@ Err_s_DataRead:
                 FlowCntOverFlg = True 'エラー発生
                 Exit For
             End If
-            If (pMode = 2) Or (pMode = 4) Then 'P2流量
+            If (pmode = 2) Or (pmode = 4) Then 'P2流量
                 If (fFlowCntP2(i) > MAX_FLOWCNT) Or ((fFlowCntP2(i) < MIN_FLOWCNT) And (fFlowCntP2(i) <> MIN_FLOWCNT)) Then
                     FlowCntOverFlg = True 'エラー発生
                     Exit For
@@ -1105,9 +1101,9 @@ Err_s_DataRead:
             End If
         Next
         If FlowCntOverFlg = True Then
-            ' pMode 1 and 3 are the single-pump modes, and 2 and 4 the two-pump modes, as in every
+            ' pmode 1 and 3 are the single-pump modes, and 2 and 4 the two-pump modes, as in every
             ' P2 branch of this function.
-            If (pMode = 1) Or (pMode = 3) Then
+            If (pmode = 1) Or (pmode = 3) Then
                 Return 1
             Else
                 Return 9
@@ -1133,7 +1129,7 @@ Err_s_DataRead:
             End If
             i += 1
         Next
-        If (pMode = 1) Or (pMode = 3) Then 'P1
+        If (pmode = 1) Or (pmode = 3) Then 'P1
             For i = 0 To SokuteiPointNum - 1
                 ' Only the start point and points with a time set need a positive P1 flow. Unused
                 ' points with time 0 may stay at 0.
@@ -1144,14 +1140,14 @@ Err_s_DataRead:
                 End If
             Next
         End If
-        If (pMode = 2) Or (pMode = 4) Then 'P2
+        If (pmode = 2) Or (pmode = 4) Then 'P2
             For i = 0 To SokuteiPointNum - 1 'i+1 = 流量point数
                 If (fFlowCnt(i) + fFlowCntP2(i)) > MAX_TOTAL_FLOWCNT Then
                     Return 8
                 End If
             Next
         End If
-        If (pMode = 2) Or (pMode = 4) Then
+        If (pmode = 2) Or (pmode = 4) Then
             If (fFlowCnt(0) = 0) And (fFlowCntP2(0) = 0) Then
                 Return 12
             End If
@@ -1187,7 +1183,7 @@ Err_s_DataRead:
             Return 10
         End If
 
-        If (pMode = 2) Or (pMode = 4) Then 'Max吐出量(Pump 2)
+        If (pmode = 2) Or (pmode = 4) Then 'Max吐出量(Pump 2)
             TotalFlowVol = 0.0F
             For i = 0 To SokuteiPointNum - 1
                 q1 = fFlowCntP2(i) / 60 '(punp分速 / 60)秒速
@@ -1217,7 +1213,7 @@ Err_s_DataRead:
             ' repeat flow delivers within 10500 μL. At 1200 μL/min (20 μL/s) that is Floor(10500 /
             ' 20) = 525 s.
             fRepeatSokuteiTime = CInt(Math.Floor(TOTAL_FLOW_VOLUME / (fRepeatFlowCnt / 60)))
-        ElseIf (pMode = 2) Or (pMode = 4) Then
+        ElseIf (pmode = 2) Or (pmode = 4) Then
             If TotalFlowVolRepP2 >= TOTAL_FLOW_VOLUME Then '測定時間再設定(P2基準)
                 fRepeatSokuteiTime = CInt(Math.Floor(TOTAL_FLOW_VOLUME / (fRepeatFlowCntP2 / 60)))
             End If
@@ -1225,7 +1221,7 @@ Err_s_DataRead:
 
         ' Recomputed here because fRepeatSokuteiTime may just have changed, and the total, with
         ' the repeat time, is checked against the limit only then.
-        fMaxSokuteiTime = CInt(GetMaxSokuteiTime())
+        fMaxSokuteiTime = GetMaxSokuteiTime()
         If fMaxSokuteiTime > TOTAL_SOKUTEI_TIME_LIMIT Then 'Total測定時間は2400秒以内
             Return 5
         End If
@@ -1247,9 +1243,8 @@ Err_s_DataRead:
         ' 0–13 with a nonzero time. Otherwise all three repeat values are cleared. If every time
         ' is 0, the previous repeat values stay unchanged.
         Dim i As Integer
-        i = 13
         If Val(fRepeatNumStr) > 1 Then
-            For i = 13 To 0 Step -1
+            For i = SokuteiPointNum - 1 To 0 Step -1
                 If fSokuteiTime(i) <> 0 Then
                     fRepeatSokuteiTime = fSokuteiTime(i)
                     fRepeatFlowCnt = fFlowCnt(i)
@@ -1307,14 +1302,14 @@ Err_s_DataRead:
             stRBuf = LineInput(FREE_FILE).TrimEnd(","c)
             fSpdTableFlowStr(iType) = stRBuf
             iType += 1S
-        Loop Until iType > 4
+        Loop Until iType > SPEED_TABLE_TYPE_NUM - 1
         '----------------- テーブルコメント(1-5) -----------------
         iType = 0
         Do
             stRBuf = LineInput(FREE_FILE).TrimEnd(","c)
             fSpdTableCommentStr(iType) = stRBuf
             iType += 1S
-        Loop Until iType > 4
+        Loop Until iType > SPEED_TABLE_TYPE_NUM - 1
         FileClose(FREE_FILE) 'スピードテーブルファイルのクローズ
 Exit_SpeedTableRead:
         Exit Sub
@@ -1322,13 +1317,13 @@ Err_SpeedTableRead:
         'File無し:設定ファイルによるDefaultspeed表設定
         FileClose(FREE_FILE)
         fSpdTableNo = 1 'Defaultmode番号
-        For iType = 0 To 4
+        For iType = 0 To SPEED_TABLE_TYPE_NUM - 1
             ' CheckSpdTable reads this as three 6-digit fields, 10, 50 and 2000, which passes its
             ' min ≤ start ≤ max test.
             fSpdTableFlowStr(iType) = "000010000050002000"
         Next
         fSpdTableCommentStr(0) = "Default"
-        For iType = 1 To 4
+        For iType = 1 To SPEED_TABLE_TYPE_NUM - 1
             fSpdTableCommentStr(iType) = ""
         Next
         ModuleLog.s_LogKado("s_SpdTableRead Error [" & Err.Number & "] [" & Err.Description & "]", 0)
@@ -1359,13 +1354,13 @@ Err_SpeedTableRead:
         Do
             PrintLine(FREE_FILE, fSpdTableFlowStr(iType) & ",")
             iType += 1S
-        Loop Until iType > 4
+        Loop Until iType > SPEED_TABLE_TYPE_NUM - 1
         '----------------- テーブルコメント(1-5) -----------------
         iType = 0
         Do
             PrintLine(FREE_FILE, fSpdTableCommentStr(iType) & ",")
             iType += 1S
-        Loop Until iType > 4
+        Loop Until iType > SPEED_TABLE_TYPE_NUM - 1
         FileClose(FREE_FILE)
         '
 Exit_s_SpeedTableWrite:
@@ -1390,7 +1385,7 @@ Err_s_SpeedTableWrite:
         Dim speedStart As Integer
         Dim speedMax As Integer
         '
-        For iType = 0 To 4
+        For iType = 0 To SPEED_TABLE_TYPE_NUM - 1
             If Not (IsNumeric(fSpdTableFlowStr(iType))) Then 'Data文字列の検査
                 Return 1
             End If
@@ -1399,7 +1394,7 @@ Err_s_SpeedTableWrite:
             End If
         Next
         '
-        For iType = 0 To 4
+        For iType = 0 To SPEED_TABLE_TYPE_NUM - 1
             speedMin = CInt(Val(Mid$(fSpdTableFlowStr(iType), 1, 6)))
             speedStart = CInt(Val(Mid$(fSpdTableFlowStr(iType), 7, 6)))
             speedMax = CInt(Val(Mid$(fSpdTableFlowStr(iType), 13, 6)))
@@ -1485,11 +1480,11 @@ Err_ECParameterRead:
         Dim flowCntStr As String
         '
         flowCntStr = ""
-        For LoopC = 1 To 14
+        For LoopC = 1 To SokuteiPointNum
             flowCntStr &= "000000"
         Next
         '
-        If (pMode = 1) Or (pMode = 3) Then
+        If (pmode = 1) Or (pmode = 3) Then
             f2PmodePumpFlg = 0
         Else
             If fFlowCntStr = flowCntStr Then
