@@ -79,7 +79,7 @@ Public Class FormECSokutei
 
         'モーダルでないformを呼ぶ時
         '１回目呼び出し
-        Me.formSample.Owner = CType(Me, Form)
+        Me.formSample.Owner = Me
 
     End Sub
 
@@ -119,9 +119,9 @@ Public Class FormECSokutei
         Dim vTime1 As Single
         Dim ji As Integer
         Dim aveCnt As Integer
-        Dim work1 As Double = 0
-        Dim work2 As Double = 0
-        Dim work3 As Double = 0
+        Dim fECSum As Double = 0
+        Dim fTempSum As Double = 0
+        Dim fAbsoluteSum As Double = 0
 
         ' Arrays are ReDim'd with upper bound DataCntMax, so indices 0 to DataCntMax are valid and
         ' the reading at index DataCntMax is still stored.
@@ -146,14 +146,14 @@ Public Class FormECSokutei
             End If
 
             For ji = 0 To aveCnt - 1 Step 1
-                work1 = work1 + ECDataRead(DataCnt - ji)
-                work2 = work2 + ECTempDataRead(DataCnt - ji)
-                work3 = work3 + ECAbsoluteDataRead(DataCnt - ji)
+                fECSum = fECSum + ECDataRead(DataCnt - ji)
+                fTempSum = fTempSum + ECTempDataRead(DataCnt - ji)
+                fAbsoluteSum = fAbsoluteSum + ECAbsoluteDataRead(DataCnt - ji)
             Next
 
-            ECData(DataCnt) = work1 / aveCnt           'データを代入
-            ECTempData(DataCnt) = work2 / aveCnt       'データを代入
-            ECAbsoluteData(DataCnt) = work3 / aveCnt   'データを代入
+            ECData(DataCnt) = fECSum / aveCnt           'データを代入
+            ECTempData(DataCnt) = fTempSum / aveCnt       'データを代入
+            ECAbsoluteData(DataCnt) = fAbsoluteSum / aveCnt   'データを代入
 
             ' X position in seconds at 5 readings per second, the same factor used for DataCntMax
             ' and the standard curve. For example, DataCnt 50 plots at 10 s.
@@ -298,8 +298,8 @@ Public Class FormECSokutei
 
 
         ' The first click only shows the file list; a later click loads the selected file.
-        If Me.ComboBox1.Visible = 0 Then              '標準ファイル名コンボボックス
-            Me.ComboBox1.Visible = 1
+        If Not Me.ComboBox1.Visible Then              '標準ファイル名コンボボックス
+            Me.ComboBox1.Visible = True
             Exit Sub
         End If
 

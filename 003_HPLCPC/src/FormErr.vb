@@ -85,10 +85,10 @@ FileRead_err:
         Dim fname As String
         Dim num As Short
 
-        Dim BF1 As Integer
-        Dim BF2 As Integer
-        Dim BF3 As Integer
-        Dim BF4 As Integer
+        Dim sStartp As Integer
+        Dim sEndp As Integer
+        Dim sReadp As Integer
+        Dim sWritep As Integer
 
         Dim i As Integer
 
@@ -104,25 +104,25 @@ FileRead_err:
 
         'ヘッダ部読込
         FileGet(num, errh, 1)
-        BF1 = errh.sStartp      'バッファ開始位置
-        BF2 = errh.sEndp        'バッファ終了位置
-        BF3 = errh.sReadp       'バッファ読出位置
-        BF4 = errh.sWritep      'バッファ書込位置
+        sStartp = errh.sStartp      'バッファ開始位置
+        sEndp = errh.sEndp        'バッファ終了位置
+        sReadp = errh.sReadp       'バッファ読出位置
+        sWritep = errh.sWritep      'バッファ書込位置
 
         ' Equal read and write positions mean an empty ring, so nothing is listed.
-        If BF3 = BF4 Then GoTo FileRead_close
+        If sReadp = sWritep Then GoTo FileRead_close
 
         'ヘッタディスプレイ部
         With ListView1
 
             'エラー発生表示
             Do
-                BF4 = BF4 - 1               '書込み位置
+                sWritep = sWritep - 1               '書込み位置
                 ' Stepping back below slot 1 wraps to the end position, so this walks newest
                 ' first.
-                If BF4 < 1 Then BF4 = BF2
+                If sWritep < 1 Then sWritep = sEndp
                 ' Record 1 is the header, so ring slot n is stored at record n+1.
-                FileGet(num, errd, BF4 + 1) 'バッファ最後のデータから読込み
+                FileGet(num, errd, sWritep + 1) 'バッファ最後のデータから読込み
 
                 'Listview表示データ設定
                 i = .Items.Count
@@ -133,7 +133,7 @@ FileRead_err:
                 .Items(i).SubItems.Add(errd.sCode)     'エラーコード
                 .Items(i).SubItems.Add(errd.sErr)      'エラー内容
 
-                If BF4 = BF3 Then Exit Do   'バッファ先頭？
+                If sWritep = sReadp Then Exit Do   'バッファ先頭？
             Loop
 
         End With
@@ -153,10 +153,10 @@ FileRead_err:
         Dim fname As String
         Dim num As Short
 
-        Dim BF1 As Integer
-        Dim BF2 As Integer
-        Dim BF3 As Integer
-        Dim BF4 As Integer
+        Dim sStartp As Integer
+        Dim sEndp As Integer
+        Dim sReadp As Integer
+        Dim sWritep As Integer
 
         Dim i As Integer
 
@@ -171,13 +171,13 @@ FileRead_err:
 
         'ヘッダ部読込
         FileGet(num, errh, 1)
-        BF1 = errh.sStartp      'バッファ開始位置
-        BF2 = errh.sEndp        'バッファ終了位置
-        BF3 = errh.sReadp       'バッファ読出位置
-        BF4 = errh.sWritep      'バッファ書込位置
+        sStartp = errh.sStartp      'バッファ開始位置
+        sEndp = errh.sEndp        'バッファ終了位置
+        sReadp = errh.sReadp       'バッファ読出位置
+        sWritep = errh.sWritep      'バッファ書込位置
 
         ' Equal read and write positions mean an empty ring, so nothing is listed.
-        If BF3 = BF4 Then GoTo FileRead_close
+        If sReadp = sWritep Then GoTo FileRead_close
 
         'ヘッタディスプレイ部
         With ListView1
@@ -186,7 +186,7 @@ FileRead_err:
 
             Do
                 ' Record 1 is the header, so ring slot n is stored at record n+1.
-                FileGet(num, errd, BF3 + 1) 'バッファ先頭から読込み
+                FileGet(num, errd, sReadp + 1) 'バッファ先頭から読込み
 
                 'Listview表示データ設定
                 i = .Items.Count
@@ -197,11 +197,11 @@ FileRead_err:
                 .Items(i).SubItems.Add(errd.sCode)     'エラーコード
                 .Items(i).SubItems.Add(errd.sErr)      'エラー内容
 
-                BF3 = BF3 + 1       '次レコード
-                If BF3 > BF2 Then BF3 = BF1
+                sReadp = sReadp + 1       '次レコード
+                If sReadp > sEndp Then sReadp = sStartp
 
                 'バッファ最後？
-                If BF4 = BF3 Then Exit Do
+                If sWritep = sReadp Then Exit Do
             Loop
 
         End With

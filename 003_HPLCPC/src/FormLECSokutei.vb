@@ -348,9 +348,9 @@ Public Class FormLECSokutei
             If DataCnt = (DataCntMax + 1) Then
 
                 If (SokuteiState = 4) Then   ' ひとやれモードの場合
-                    s_LogKado("最大受信データ数 [" & CStr(DataCntMax) & "]受信　グラフ表示終了", 2)
+                    s_LogKado("最大受信データ数 [" & DataCntMax & "]受信　グラフ表示終了", 2)
                 ElseIf (SokuteiState = 5) Then   ' 測定モードの場合
-                    s_LogKado("最大受信データ数 [" & CStr(DataCntMax) & "]受信　測定終了", 2)
+                    s_LogKado("最大受信データ数 [" & DataCntMax & "]受信　測定終了", 2)
                 End If
                 DataCnt += 1
 
@@ -362,9 +362,9 @@ Public Class FormLECSokutei
             ' Each record is fixed width: characters 1-9 are EC, 10-18 UV and 19-27 Vis/NIR. Val
             ' reads only a leading number and gives 0 when there is none, so a short or garbled
             ' field plots as zero rather than raising an error.
-            ECDataRead(DataCnt) = CDbl(Val(Mid(rDdata, 1, 9)))
-            UVDataRead(DataCnt) = CDbl(Val(Mid(rDdata, 10, 9)))
-            VisDataRead(DataCnt) = CDbl(Val(Mid(rDdata, 19, 9)))
+            ECDataRead(DataCnt) = Val(Mid(rDdata, 1, 9))
+            UVDataRead(DataCnt) = Val(Mid(rDdata, 10, 9))
+            VisDataRead(DataCnt) = Val(Mid(rDdata, 19, 9))
 
             ' 平均処理(ave_cntは1以上. fAveCntは0もあり得る)
             If DataCnt + 1 < fAveCnt Then
@@ -402,11 +402,11 @@ Public Class FormLECSokutei
             'chart 折れ線グラフ
             If CheckAddPointTiming() Then
                 ' UV
-                Chart1.Series(0).Points.AddXY(CDbl(t), UVData(DataCnt))
+                Chart1.Series(0).Points.AddXY(t, UVData(DataCnt))
                 ' Vis
-                Chart1.Series(1).Points.AddXY(CDbl(t), VisData(DataCnt))
+                Chart1.Series(1).Points.AddXY(t, VisData(DataCnt))
                 ' EC
-                Chart1.Series(2).Points.AddXY(CDbl(t), ECData(DataCnt))
+                Chart1.Series(2).Points.AddXY(t, ECData(DataCnt))
 
             End If
 
@@ -508,7 +508,7 @@ Public Class FormLECSokutei
         ' the arrays below hold 3001 entries. ReDim discards the previous run's data.
         DataCntMax = CInt(fMaxSokuteiTime * 5.0)
 
-        s_LogKado("最大受信データ数 [" & CStr(DataCntMax) & "]", 3)
+        s_LogKado("最大受信データ数 [" & DataCntMax & "]", 3)
 
         ' 2017.06.02 測定データ配列の再設定
         ReDim DarkData(DataCntMax)
@@ -626,8 +626,8 @@ Public Class FormLECSokutei
                         aAxisY5Y6 = ChartY5Y6Axis.ChartAreas(0).AxisY
                         aAxisY5Y6.Minimum = -0.005          'Y5のみmainの座標を設定
                         aAxisY5Y6.Maximum = 0.0275
-                        fMaxDataValue = CDbl(MAX_UV_DATA_VALUE)
-                        fMinDataValue = CDbl(MIN_UV_DATA_VALUE)
+                        fMaxDataValue = MAX_UV_DATA_VALUE
+                        fMinDataValue = MIN_UV_DATA_VALUE
                         fpStdDataRead = CType(StdUVDataRead.Clone, Double())
                     ElseIf ComboBox_OverwriteItem.SelectedIndex = (1) Then
                         Chart1.Series(4).ChartArea = "ChartAreaY3"
@@ -635,15 +635,15 @@ Public Class FormLECSokutei
                         aAxisY5Y6 = ChartY5Y6Axis.ChartAreas(0).AxisY
                         aAxisY5Y6.Minimum = -0.0025          'Y5のみmainの座標を設定
                         aAxisY5Y6.Maximum = 0.03
-                        fMaxDataValue = CDbl(MAX_VIS_DATA_VALUE)
-                        fMinDataValue = CDbl(MIN_VIS_DATA_VALUE)
+                        fMaxDataValue = MAX_VIS_DATA_VALUE
+                        fMinDataValue = MIN_VIS_DATA_VALUE
                         fpStdDataRead = CType(StdVisDataRead.Clone, Double())
                     Else
                         Chart1.Series(4).YAxisType = AxisType.Secondary
                         aAxis = Chart1.ChartAreas(0).AxisY2      ' Y3側EC用Axis
                         aAxisY5Y6 = ChartY5Y6Axis.ChartAreas(0).AxisY2
-                        fMaxDataValue = CDbl(MAX_EC_DATA_VALUE)
-                        fMinDataValue = CDbl(MIN_EC_DATA_VALUE)
+                        fMaxDataValue = MAX_EC_DATA_VALUE
+                        fMinDataValue = MIN_EC_DATA_VALUE
                         fpStdDataRead = CType(StdECDataRead.Clone, Double())
                     End If
 
