@@ -7,8 +7,7 @@ Module ModuleStdFile
     Public fStdName(7) As String
     Public fStdFileName(7) As String
 
-    Public Function StdListRead(path As String) As String
-        Dim s As String
+    Public Function StdListRead(path As String) As Integer
         Dim filepath As String
         Dim fileNo As Short
         Dim readBuf As String
@@ -18,7 +17,6 @@ Module ModuleStdFile
         Dim enc As System.Text.Encoding = System.Text.Encoding.GetEncoding("Shift_JIS") 'Ver1.1.0.4
 
         On Error GoTo ErrorHandle
-        readBuf = ""
 
         filepath = path
         'ファイルを開く
@@ -67,7 +65,6 @@ ErrorHandle:
         Dim i As Integer
 
         On Error GoTo ErrorHandle
-        s = ""
 
 
         'ファイルを開く

@@ -101,16 +101,16 @@ Public Class HardCopyClass
         '??????????????????
         If objPrinter Is Nothing Then objPrinter = New PrintDocument()
         '???{?̂̂??T?C?Y?i?E?P?P?s?N?Z???j
-        lngHeight = CDbl((bmp.Height * 10) / 2.54)
+        lngHeight = bmp.Height * 10 / 2.54
         ' Pixel counts are scaled as if one pixel were one millimetre into hundredths of an inch,
         ' the unit of the page bounds: 254 px gives 1000, that is 10 inches.
-        lngWidth = CDbl((bmp.Width * 10) / 2.54)
+        lngWidth = bmp.Width * 10 / 2.54
 
         '?y??j?i?y?b?g???????̂Ö???y?????????A???T????y?]??
-        lngYLeft = CDbl((lngYohakuLeft * 10) / 2.54)
-        lngYTop = CDbl((lngYohakuTop * 10) / 2.54)
-        lngYRight = CDbl((lngYohakuRight * 10) / 2.54)
-        lngYBottom = CDbl((lngYohakuBottom * 10) / 2.54)
+        lngYLeft = lngYohakuLeft * 10 / 2.54
+        lngYTop = lngYohakuTop * 10 / 2.54
+        lngYRight = lngYohakuRight * 10 / 2.54
+        lngYBottom = lngYohakuBottom * 10 / 2.54
 
         lngYWidth = lngYLeft + lngYRight
         lngYHeight = lngYTop + lngYBottom
