@@ -3,7 +3,7 @@ Imports HPLC_PC
 
 ''' <summary>
 ''' 003 HPLCPC against frames the simulator never sends, played by hand on a bare line: repeat
-''' cycles (ER888, P12), the analyser's errors and the scale-over check (P9).
+''' cycles (ER888), the analyser's errors and the scale-over check.
 ''' </summary>
 Public Class PcAnalyserFrameTests
 
@@ -72,7 +72,7 @@ Public Class PcAnalyserFrameTests
     End Function
 
     <Fact>
-    Public Sub P12_RepeatCyclesThenSingleMode()
+    Public Sub RepeatCyclesThenSingleMode()
         ResetFiles()
         WriteSettei(6, "03")                            ' 3 cycles of 6 s: 18 s, 90 samples
         Using a As New HandAnalyser
@@ -106,7 +106,7 @@ Public Class PcAnalyserFrameTests
     End Sub
 
     <Fact>
-    Public Sub P9_AnalyserErrorsAndScaleOverStopTheRunWithAnErrorState()
+    Public Sub AnalyserErrorsAndScaleOverStopTheRunWithAnErrorState()
         ResetFiles()
         WriteSettei(60)
         Using a As New HandAnalyser
@@ -144,7 +144,7 @@ Public Class PcAnalyserFrameTests
     End Sub
 
     <Fact>
-    Public Sub P9_RefusedThenUnansweredIsATimeout()
+    Public Sub RefusedThenUnansweredIsATimeout()
         ResetFiles()
         ' PR refused, and its resend unanswered: the retry timer runs on to 101.
         Using a As New HandAnalyser

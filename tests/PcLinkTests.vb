@@ -1,7 +1,7 @@
 Imports HPLC_PC
 
 ''' <summary>
-''' 003 HPLCPC against the simulator over the serial-line stand-in (P2–P5, P9, P11, P14).
+''' 003 HPLCPC against the simulator over the serial-line stand-in.
 ''' </summary>
 Public Class PcLinkTests
 
@@ -25,7 +25,7 @@ Public Class PcLinkTests
     End Function
 
     <Fact>
-    Public Sub P2_P14_ConnectLearnsTheModeAndExitClosesThePort()
+    Public Sub ConnectLearnsTheModeAndExitClosesThePort()
         ResetFiles()
         Using New Line(7)
             Dim main As FormMainHPLC = Connect()
@@ -45,7 +45,7 @@ Public Class PcLinkTests
     End Sub
 
     <Fact>
-    Public Sub P3_MeasurementSavesTheStreamedValues()
+    Public Sub MeasurementSavesTheStreamedValues()
         ResetFiles()
         WriteSettei(6)                                  ' 6 s at 500 μL/min (50 μL, the least): 30 samples
         Using New Line(7)
@@ -86,7 +86,7 @@ Public Class PcLinkTests
     End Sub
 
     <Fact>
-    Public Sub P4_GraphOnlyRunSavesNothing()
+    Public Sub GraphOnlyRunSavesNothing()
         ResetFiles()
         WriteSettei(6)
         Using New Line(1)
@@ -108,7 +108,7 @@ Public Class PcLinkTests
     End Sub
 
     <Fact>
-    Public Sub P5_StopFromTheScreen()
+    Public Sub StopFromTheScreen()
         ResetFiles()
         WriteSettei(60)
         Using New Line(7)
@@ -132,7 +132,7 @@ Public Class PcLinkTests
     End Sub
 
     <Fact>
-    Public Sub P9_ParameterErrorStopsTheRunBeforeItStarts()
+    Public Sub ParameterErrorStopsTheRunBeforeItStarts()
         ResetFiles()
         WriteSettei(0)                                  ' no time: CheckParameter 3
         Using New Line(7)
@@ -156,7 +156,7 @@ Public Class PcLinkTests
     End Sub
 
     <Fact>
-    Public Sub P9_AnalyserInAnUnknownModeAnswers501()
+    Public Sub AnalyserInAnUnknownModeAnswers501()
         ResetFiles()
         Using New Line(12)
             Dim main As FormMainHPLC = Connect()
@@ -172,7 +172,7 @@ Public Class PcLinkTests
     End Sub
 
     <Fact>
-    Public Sub P9_NoAnalyserOnTheLine()
+    Public Sub NoAnalyserOnTheLine()
         ResetFiles()
         File.Delete(Path.Combine(Line.PcSide, "COM1"))
         Directory.CreateDirectory(Line.PcSide)
@@ -190,7 +190,7 @@ Public Class PcLinkTests
     End Sub
 
     <Fact>
-    Public Sub P9_NoAnswerIsATimeout()
+    Public Sub NoAnswerIsATimeout()
         ResetFiles()
         Dim main As FormMainHPLC
         Using New Line(7)
@@ -208,7 +208,7 @@ Public Class PcLinkTests
     End Sub
 
     <Fact>
-    Public Sub P11_PrimingAndShortPriming()
+    Public Sub PrimingAndShortPriming()
         ResetFiles()
         Using New Line(7)
             Dim main As FormMainHPLC = Connect()

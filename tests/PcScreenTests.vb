@@ -1,6 +1,6 @@
 Imports HPLC_PC
 
-''' <summary>003 HPLCPC: the main window and the measurement screens (P1, P3, P6, P7, P10, P13).</summary>
+''' <summary>003 HPLCPC: the main window and the measurement screens.</summary>
 Public Class PcScreenTests
 
     Friend Shared Function ShowMain() As FormMainHPLC
@@ -25,7 +25,7 @@ Public Class PcScreenTests
     End Function
 
     <Fact>
-    Public Sub P1_StartShowsTheSettings()
+    Public Sub StartShowsTheSettings()
         ResetFiles()
         Dim main As FormMainHPLC = ShowMain()
         Try
@@ -47,7 +47,7 @@ Public Class PcScreenTests
     End Sub
 
     <Fact>
-    Public Sub P8_AveragingCountIsKept()
+    Public Sub AveragingCountIsKept()
         ResetFiles()
         Dim main As FormMainHPLC = ShowMain()
         Try
@@ -61,7 +61,7 @@ Public Class PcScreenTests
     End Sub
 
     <Fact>
-    Public Sub P3_ScreensPlotAndWidenTheirAxes()
+    Public Sub ScreensPlotAndWidenTheirAxes()
         ResetFiles()
         Dim main As FormMainHPLC = ShowMain()
         Try
@@ -95,7 +95,7 @@ Public Class PcScreenTests
     End Sub
 
     <Fact>
-    Public Sub P3_FirstReadingsAreAveragedOverWhatCameAndTheCountIsCapped()
+    Public Sub FirstReadingsAreAveragedOverWhatCameAndTheCountIsCapped()
         ResetFiles()
         WriteSettei(1)                      ' 1 s: samples 0 to 5 are kept
         Dim main As FormMainHPLC = ShowMain()
@@ -125,7 +125,7 @@ Public Class PcScreenTests
     End Sub
 
     <Fact>
-    Public Sub P6_StandardOverlayWidensTheAxisAndSpareEntriesAreRefused()
+    Public Sub StandardOverlayWidensTheAxisAndSpareEntriesAreRefused()
         ResetFiles()
         ' A standard with a UV peak of 0.1: the left axis doubles once, 0.0275 to 0.055; its Vis
         ' peak of 0.05 doubles the Vis axis, 0.03 to 0.06.
@@ -166,7 +166,7 @@ Public Class PcScreenTests
     End Sub
 
     <Fact>
-    Public Sub P7_HiddenTracesAreKeptInTheSettings()
+    Public Sub HiddenTracesAreKeptInTheSettings()
         ResetFiles()
         Dim main As FormMainHPLC = ShowMain()
         Try
@@ -190,7 +190,7 @@ Public Class PcScreenTests
     End Sub
 
     <Fact>
-    Public Sub P13_PrintButtonsCallTheHardCopyLibrary()
+    Public Sub PrintButtonsCallTheHardCopyLibrary()
         ResetFiles()
         Dim main As FormMainHPLC = ShowMain()
         Try
@@ -208,7 +208,7 @@ Public Class PcScreenTests
     End Sub
 
     <Fact>
-    Public Sub P10_ErrorHistoryListsOldestFirstAndReturnsToTheMainWindow()
+    Public Sub ErrorHistoryListsOldestFirstAndReturnsToTheMainWindow()
         ResetFiles()
         Dim main As FormMainHPLC = ShowMain()
         Try

@@ -1,5 +1,5 @@
 ''' <summary>
-''' 004 HPLCSIM, started by serial-line.sh, answering a peer on the PC's side (M1, M2).
+''' 004 HPLCSIM, started by serial-line.sh, answering a peer on the PC's side.
 ''' </summary>
 Public Class SimulatorTests
 
@@ -11,7 +11,7 @@ Public Class SimulatorTests
     End Function
 
     <Fact>
-    Public Sub M1_M2_AnswersAsTheAnalyserAndStreamsTheRecording()
+    Public Sub AnswersAsTheAnalyserAndStreamsTheRecording()
         Using l As New Line(7), p As New Peer
             p.Send("DI")
             Assert.Equal("ACK", p.Receive())
@@ -36,7 +36,7 @@ Public Class SimulatorTests
     End Sub
 
     <Fact>
-    Public Sub M2_AcknowledgesByLengthAndCode()
+    Public Sub AcknowledgesByLengthAndCode()
         Using l As New Line(7), p As New Peer
             For Each f As String In {"IN", "PR0005", "XX", "ASX"}
                 p.Send(f)
@@ -57,7 +57,7 @@ Public Class SimulatorTests
     End Sub
 
     <Fact>
-    Public Sub M2_StreamEndsWithTheRecordingOrOnAE()
+    Public Sub StreamEndsWithTheRecordingOrOnAE()
         Dim name As String = Path.Combine(BinDir, "Short.csv")
         File.WriteAllLines(name, Recording.Take(19))             ' three samples
         Using l As New Line(1, name), p As New Peer
@@ -86,7 +86,7 @@ Public Class SimulatorTests
     End Sub
 
     <Fact>
-    Public Sub M2_PrimingAnswersAfterItsTimeAndAWrongModeGives501()
+    Public Sub PrimingAnswersAfterItsTimeAndAWrongModeGives501()
         Using l As New Line(7), p As New Peer
             p.Send("RE")
             Assert.Equal("ACK", p.Receive())

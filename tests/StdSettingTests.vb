@@ -1,6 +1,6 @@
 Imports HPLC_StdSetting
 
-''' <summary>001 HPLCStdSetting: the standard-list editor (jobs S1–S4).</summary>
+''' <summary>001 HPLCStdSetting: the standard-list editor.</summary>
 Public Class StdSettingTests
 
     Private Shared ReadOnly ListFile As String = Path.Combine(BinDir, "HPLC_StdList.txt")
@@ -12,7 +12,7 @@ Public Class StdSettingTests
     End Function
 
     <Fact>
-    Public Sub S1_StartShowsTheListReadFromTheFile()
+    Public Sub StartShowsTheListReadFromTheFile()
         ResetFiles()
         Dim f As FormMain = OpenEditor()
         Try
@@ -27,7 +27,7 @@ Public Class StdSettingTests
     End Sub
 
     <Fact>
-    Public Sub S1_MissingOrShortFileShowsTheFailureAndDefaults()
+    Public Sub MissingOrShortFileShowsTheFailureAndDefaults()
         For Each content As String In {Nothing, "11Sample1" & vbLf}
             ResetFiles()
             If content Is Nothing Then File.Delete(ListFile) Else File.WriteAllText(ListFile, content)
@@ -46,7 +46,7 @@ Public Class StdSettingTests
     End Sub
 
     <Fact>
-    Public Sub S2_PickingAnEntryShowsItsFields()
+    Public Sub PickingAnEntryShowsItsFields()
         ResetFiles()
         Dim f As FormMain = OpenEditor()
         Try
@@ -61,7 +61,7 @@ Public Class StdSettingTests
     End Sub
 
     <Fact>
-    Public Sub S3_EditWriteAndReload()
+    Public Sub EditWriteAndReload()
         ResetFiles()
         Dim f As FormMain = OpenEditor()
         Try
@@ -92,7 +92,7 @@ Public Class StdSettingTests
     End Sub
 
     <Fact>
-    Public Sub S3_ShortNameIsPaddedToTwentyBytes()
+    Public Sub ShortNameIsPaddedToTwentyBytes()
         ResetFiles()
         Dim f As FormMain = OpenEditor()
         Try
@@ -117,7 +117,7 @@ Public Class StdSettingTests
     End Sub
 
     <Fact>
-    Public Sub S4_FileDialogPicksTheDataFile()
+    Public Sub FileDialogPicksTheDataFile()
         ResetFiles()
         Dim f As FormMain = OpenEditor()
         Try
