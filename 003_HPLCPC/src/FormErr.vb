@@ -95,7 +95,7 @@ FileRead_err:
         On Error GoTo FileRead_err
 
         'ファイル名設定
-        fname = My.Application.Info.DirectoryPath & "\Data\Err_Data.txt"
+        fname = My.Application.Info.DirectoryPath & dataDName & errFName
 
         'ファイルオープン
         num = FreeFile()
@@ -163,7 +163,7 @@ FileRead_err:
         On Error GoTo FileRead_err
 
         'ファイル名設定
-        fname = My.Application.Info.DirectoryPath & "\Data\Err_Data.txt"
+        fname = My.Application.Info.DirectoryPath & dataDName & errFName
 
         'ファイルオープン
         num = FreeFile()

@@ -41,10 +41,6 @@ Module ModuleFile
     Public lastErrMsg As String
     Public errh As errHeadRec
     Public errd As errDataRec
-    ''' <summary>
-    ''' s_LogErrR and s_LogErrInit spell this path out as "\Data\Err_Data.txt", which is dataDName
-    ''' &amp; errFName. Keep the literals and these constants in step.
-    ''' </summary>
     Public Const errFName As String = "\Err_Data.txt"
     Public Const dataDName As String = "\Data"
 
@@ -500,7 +496,7 @@ Err1:
         On Error GoTo Err0
 
         Dim fName As String
-        fName = My.Application.Info.DirectoryPath & "\Data\Err_Data.txt"
+        fName = My.Application.Info.DirectoryPath & dataDName & errFName
         Dim fn As Short
 
         Dim sErrMsg As String
@@ -651,7 +647,7 @@ Err0:
         dName = Dir$(tmpBuf, vbDirectory)
         If dName = "" Then MkDir(tmpBuf)
 
-        fName = My.Application.Info.DirectoryPath & "\Data\Err_Data.txt"
+        fName = My.Application.Info.DirectoryPath & dataDName & errFName
 
         ' 2021.03.29 なぜか必ず作り直していた⇒作り直さないように修正
         dName = Dir$(fName)
@@ -1133,7 +1129,6 @@ Err1:
     ''' </summary>
     Private Sub SetRepeatParam()
         Dim i As Integer
-        i = SokuteiPointNum - 1
         If Val(fRepeatNumStr) > 1 Then
             For i = SokuteiPointNum - 1 To 0 Step -1
                 If fSokuteiTime(i) <> 0 Then

@@ -440,7 +440,7 @@ Err_s_DataWrite:
         On Error GoTo Err_s_LogErrR
         '
         Dim sErrMsg As String
-        path = My.Application.Info.DirectoryPath & "\Data\Err_Data.txt" 'ログフォルダ内エラーログパス
+        path = My.Application.Info.DirectoryPath & dataDName & errFName 'ログフォルダ内エラーログパス
         '
         '----------------- Δerr（エラーログ書込） -----------------
         Select Case Val(sErrCode)
@@ -591,7 +591,7 @@ Err_s_LogErrR:
             MkDir(path) 'ログ用ディレクトリ作成
         End If
         '----------------- エラーログ存在チェック -----------------
-        path = My.Application.Info.DirectoryPath & "\Data\Err_Data.txt"
+        path = My.Application.Info.DirectoryPath & dataDName & errFName
         sBuf = Dir(path, FileAttribute.Normal)
         If sBuf = "" Then 'エラーログ 無し
             errh.sStartp = Format(1, "00000")
