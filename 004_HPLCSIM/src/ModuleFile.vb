@@ -1157,7 +1157,7 @@ Err_s_DataRead:
         For i = 0 To SokuteiPointNum - 1 'Max吐出量(P1)
             q1 = fFlowCnt(i) / 60 '(punp分速 / 60)秒速
             q2 = fFlowCnt(i + 1) / 60
-            time = CDbl(fSokuteiTime(i + 1) - fSokuteiTime(i)) '秒数
+            time = fSokuteiTime(i + 1) - fSokuteiTime(i) '秒数
             ' Volume over a segment is the trapezoid under a linear ramp between the two flows, in
             ' μL. For 1000 to 1200 μL/min over 60 s: 16.67 × 60 + (20 − 16.67) × 60 / 2 ≈ 1100 μL.
             ' The running total must stay under 10500 μL.
@@ -1170,7 +1170,7 @@ Err_s_DataRead:
                 ' scan. That is the segment with no following point or an empty next point, and
                 ' the value is end flow per second × end time.
                 If (i >= SokuteiPointNum - 2) OrElse ((fFlowCnt(i + 2) = 0) And (fSokuteiTime(i + 2) = 0)) Then
-                    time = CDbl(fSokuteiTime(i + 1))
+                    time = fSokuteiTime(i + 1)
                     TotalFlowVolRep = q2 * time '単位:uL
                     Exit For
                 End If
@@ -1188,14 +1188,14 @@ Err_s_DataRead:
             For i = 0 To SokuteiPointNum - 1
                 q1 = fFlowCntP2(i) / 60 '(punp分速 / 60)秒速
                 q2 = fFlowCntP2(i + 1) / 60
-                time = CDbl(fSokuteiTime(i + 1) - fSokuteiTime(i)) '秒数
+                time = fSokuteiTime(i + 1) - fSokuteiTime(i) '秒数
                 TotalFlowVol = TotalFlowVol + q1 * time + (q2 - q1) * time / 2 '最大吐出量
                 If TotalFlowVol >= TOTAL_FLOW_VOLUME Then
                     Return 6
                 End If
                 If Val(fRepeatNumStr) > 1 Then 'Pump停止リピートの事前予測
                     If (i >= SokuteiPointNum - 2) OrElse ((fFlowCntP2(i + 2) = 0) And (fSokuteiTime(i + 2) = 0)) Then
-                        time = CDbl(fSokuteiTime(i + 1))
+                        time = fSokuteiTime(i + 1)
                         TotalFlowVolRepP2 = q2 * time '単位:uL
                         Exit For
                     End If
